@@ -448,7 +448,7 @@ Partial Public Class FLMain
                 AddZuweisungshistory()
 
                 ' An empty "''" keeps the IN list valid when no rooms were selected.
-                Me.dgvNutz.DataSource = TORTERIO.BLL.FMFlaechenLayer.GetNutzflaechen(m_datasource, cmbNorm.SelectedValue, If(m_RKVIds Is Nothing, "''", m_RKVIds))
+                Me.dgvNutz.DataSource = DBLayer.GetNutzflaechen(m_datasource, cmbNorm.SelectedValue, If(m_RKVIds Is Nothing, "''", m_RKVIds))
             Else
                 MsgBox("Fehler beim Zuweisen!", MsgBoxStyle.Critical, "Zuweisen...")
             End If
@@ -520,7 +520,7 @@ Partial Public Class FLMain
                 'SQLParameters
                 Dim gversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 1, arrRKVIds(0).Substring(0, 6))
                 Dim dversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 2, arrRKVIds(0).Substring(0, 6))
-                Dim kversid As String = TORTERIO.BLL.FMVersionLayer.GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 4, arrRKVIds(0).Substring(0, 6))
+                Dim kversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 4, arrRKVIds(0).Substring(0, 6))
 
                 ' Starts with a space so the parameter is never empty when no Bestand version
                 ' exists. Otherwise it looks like " 4,7".

@@ -1,9 +1,9 @@
-Imports ISH.XMLStructure
-Imports ISH.BLL
-Imports LROOESecurity
+Imports TORTERIO.XMLStructure
+Imports TORTERIO.BLL
+Imports DRARALIOSecure
 
 Partial Public Class FLMain
-    Inherits ISH.PlugInLib.AbstractPlugInUC
+    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
 
 
 
@@ -14,7 +14,7 @@ Partial Public Class FLMain
             Dim kommentarcheck As Boolean
             kommentarcheck = CheckKommentarFeld()
             For Each tmp_RKVId As String In m_arrRKVIds
-                FMFlaechenLayer.SaveMietflaechen(m_datasource, tmp_RKVId, kommentarcheck, CBFLKommentar.Text, checkMietflaeche(), CInt(cmbVersion.SelectedItem("ID")), LROOESecurityProvider.CurrentUser.ID)
+                FMFlaechenLayer.SaveMietflaechen(m_datasource, tmp_RKVId, kommentarcheck, CBFLKommentar.Text, checkMietflaeche(), CInt(cmbVersion.SelectedItem("ID")), DRARALIOSecurityProvider.CurrentUser.ID)
             Next
             ' Indeterminate means mixed values or a reset, so the per-room rented assignment is
             ' only written when the box has a definite state.
@@ -23,7 +23,7 @@ Partial Public Class FLMain
                 ' not an error.
                 Dim rkvids(m_arrRKVIds.Count - 1) As String
                 m_arrRKVIds.CopyTo(rkvids, 0)
-                FMCommon.RaumZuweisenMietflaeche(m_datasource, rkvids, LROOESecurityProvider.CurrentUser.ID, chkMietflaeche.Checked)
+                FMCommon.RaumZuweisenMietflaeche(m_datasource, rkvids, DRARALIOSecurityProvider.CurrentUser.ID, chkMietflaeche.Checked)
             End If
 
             LoadCBLFKommentar()
@@ -61,8 +61,8 @@ Partial Public Class FLMain
                 FMFlaechenLayer.SaveBauteil(m_datasource, tmp_RKVId, tbBauteilSave.Text)
                 ' The version comes from VersionID here, while SaveMietflaechen takes the ID of
                 ' the selected cmbVersion item.
-                FMFlaechenLayer.SaveBauteilZusatz(m_datasource, tmp_RKVId, VersionID, tbBauteilSave.Text, LROOESecurityProvider.CurrentUser.ID)
-                FMFlaechenLayer.SaveMietflaechen(m_datasource, tmp_RKVId, kommentarcheck, CBFLKommentar.Text, checkMietflaeche(), CInt(cmbVersion.SelectedItem("ID")), LROOESecurityProvider.CurrentUser.ID)
+                FMFlaechenLayer.SaveBauteilZusatz(m_datasource, tmp_RKVId, VersionID, tbBauteilSave.Text, DRARALIOSecurityProvider.CurrentUser.ID)
+                FMFlaechenLayer.SaveMietflaechen(m_datasource, tmp_RKVId, kommentarcheck, CBFLKommentar.Text, checkMietflaeche(), CInt(cmbVersion.SelectedItem("ID")), DRARALIOSecurityProvider.CurrentUser.ID)
             Next
             ' Publishing runs once, after every room has been saved.
             m_DataProvider.PublishAllInternal(VersionID, AllowRead, True, "")
@@ -247,12 +247,12 @@ Partial Public Class FLMain
         Try
             ' The comparison report needs a property ID. Without one the click does nothing.
             If Not m_LiegId = String.Empty Then
-                Dim RBtest As ISH.BLL.Versionsvergleich
-                RBtest = New ISH.BLL.Versionsvergleich(m_datasource, m_LiegId, cmbVersion.SelectedValue, LROOESecurityProvider.CurrentUser.Name, "FMVersion", 3)
+                Dim RBtest As TORTERIO.BLL.Versionsvergleich
+                RBtest = New TORTERIO.BLL.Versionsvergleich(m_datasource, m_LiegId, cmbVersion.SelectedValue, DRARALIOSecurityProvider.CurrentUser.Name, "FMVersion", 3)
                 RBtest.ShowDialog()
             End If
         Catch ex As Exception
-            ISH.LogHandler.ShowError(GetType(FLMain), "Fehler beim Versionsvergleich-Bericht " + ex.Message, ex)
+            TORTERIO.LogHandler.ShowError(GetType(FLMain), "Fehler beim Versionsvergleich-Bericht " + ex.Message, ex)
         End Try
     End Sub
 

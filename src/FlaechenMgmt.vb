@@ -2,7 +2,7 @@ Imports TORTERIO.PlugInLib
 Imports TORTERIO.TORTERIO2DEngine
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.BLL
-Imports TORTERIO.BLL.LROOE
+Imports TORTERIO.BLL.DRARALIO
 Imports System.Windows.Forms
 Imports Microsoft.Reporting.WinForms
 Imports System.IO
@@ -57,7 +57,7 @@ Public Class FlaechenMgmt
             If Not lixegids Is Nothing AndAlso lixegids.Length > 0 AndAlso lixegids(0) <> String.Empty Then
                 Dim reportPath As String = PlugInManager.ReportsPath
                 ' Definieren des Berichts 
-                Dim frep As New FReports(reportPath, "FM", lixegids, Me.m_ds.Connection, selRkvIds, LROOESecurityProvider.CurrentUser.Name, ReportWindowStyle.singlewindow, EnumReportAusgabe.RDLC)
+                Dim frep As New FReports(reportPath, "FM", lixegids, Me.m_ds.Connection, selRkvIds, DRARALIOSecurityProvider.CurrentUser.Name, ReportWindowStyle.singlewindow, EnumReportAusgabe.RDLC)
 
                 AddHandler frep.FormClosing, AddressOf Me.ReportFormClosing
                 AddHandler frep.ArrangeReportWindows, AddressOf Me.ArrangeReportWindows
@@ -68,7 +68,7 @@ Public Class FlaechenMgmt
 
                 Dim lversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 1, lixegids(0).Substring(0, 6))
                 Dim dversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 2, lixegids(0).Substring(0, 6))
-                Dim kversid As String = TORTERIO.BLL.FMVersionLayer.GetRelatedVersionsOrActual(Me.m_ds, versID, 4, lixegids(0).Substring(0, 6))
+                Dim kversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 4, lixegids(0).Substring(0, 6))
                 ' The value starts with a space, so with no matching rows the parameter is " ",
                 ' not empty. With ids 5 and 7 it is " 5,7".
                 Dim Alleversid As String = " "

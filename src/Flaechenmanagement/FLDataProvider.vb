@@ -1,11 +1,11 @@
-Imports ISH
-Imports ISH.PlugInLib
+Imports TORTERIO
+Imports TORTERIO.PlugInLib
 Imports log4net
-Imports ISH.XMLStructure.XMLDocument
+Imports TORTERIO.XMLStructure.XMLDocument
 Imports GarlaRen.My.Resources
-Imports ISH.BLL.FMVersionLayer
-Imports ISH.BLL
-Imports ISH.BLL.Common
+Imports TORTERIO.BLL.FMVersionLayer
+Imports TORTERIO.BLL
+Imports TORTERIO.BLL.Common
 Imports DRARALIOSecure
 
 Namespace Flaechenmanagement
@@ -13,11 +13,11 @@ Namespace Flaechenmanagement
     ''' Loads area management data per floor and version and publishes it per room, keyed by RKV_ID.
     ''' </summary>
     Public Class FLDataProvider
-        Implements ISH.XMLStructure.IElementsDataProvider
+        Implements TORTERIO.XMLStructure.IElementsDataProvider
 
         'Private members, for the DB sake
-        Private m_PManager As ISH.PlugInLib.PlugInManager
-        Private m_ds As ISH.XMLStructure.ISHDataSource
+        Private m_PManager As TORTERIO.PlugInLib.PlugInManager
+        Private m_ds As TORTERIO.XMLStructure.TORTERIODataSource
         Private m_Log As ILog
         Private m_Norm As Integer = 1
 
@@ -31,7 +31,7 @@ Namespace Flaechenmanagement
             m_Log.Debug("FLDataProvider: Initialisiert")
         End Sub
 
-        Public Sub New(ByVal PManager As ISH.PlugInLib.PlugInManager, ByVal ds As ISH.XMLStructure.ISHDataSource)
+        Public Sub New(ByVal PManager As TORTERIO.PlugInLib.PlugInManager, ByVal ds As TORTERIO.XMLStructure.TORTERIODataSource)
             m_Log = LogManager.GetLogger(GetType(FLMain))
             m_PManager = PManager
             m_ds = ds
@@ -47,25 +47,25 @@ Namespace Flaechenmanagement
             End Set
         End Property
 
-        Public ReadOnly Property Name() As String Implements ISH.XMLStructure.IElementsDataProvider.Name
+        Public ReadOnly Property Name() As String Implements TORTERIO.XMLStructure.IElementsDataProvider.Name
             Get
                 Return "FLManData"
             End Get
         End Property
 
-        Public ReadOnly Property ProvidedName() As String Implements ISH.XMLStructure.IElementsDataProvider.ProvidedName
+        Public ReadOnly Property ProvidedName() As String Implements TORTERIO.XMLStructure.IElementsDataProvider.ProvidedName
             Get
                 Return "Flaechenmanagement"
             End Get
         End Property
 
-        Public ReadOnly Property ProvidedName2() As String Implements ISH.XMLStructure.IElementsDataProvider.ProvidedName2
+        Public ReadOnly Property ProvidedName2() As String Implements TORTERIO.XMLStructure.IElementsDataProvider.ProvidedName2
             Get
                 Return String.Empty
             End Get
         End Property
 
-        Public ReadOnly Property ProvidedName3() As String Implements ISH.XMLStructure.IElementsDataProvider.ProvidedName3
+        Public ReadOnly Property ProvidedName3() As String Implements TORTERIO.XMLStructure.IElementsDataProvider.ProvidedName3
             Get
                 Return String.Empty
             End Get
@@ -136,7 +136,7 @@ Namespace Flaechenmanagement
         End Sub
 
 
-        Public Function PublishAll(ByVal Doc As ISH.XMLStructure.XMLDocument.XMLDoc) As System.Int32 Implements ISH.XMLStructure.IElementsDataProvider.PublishAll
+        Public Function PublishAll(ByVal Doc As TORTERIO.XMLStructure.XMLDocument.XMLDoc) As System.Int32 Implements TORTERIO.XMLStructure.IElementsDataProvider.PublishAll
             Try
                 Dim floors() As String = ObjectKeyProvider.GetFloorIds_FromROOMs_Arr(Doc)
                 m_Log.Debug("FLDataProvider: " & Join(floors, ","))
@@ -172,7 +172,7 @@ Namespace Flaechenmanagement
             Return "'" & value.Replace("'", "''") & "'"
         End Function
 
-        Public Function PublishData(ByVal Doc As ISH.XMLStructure.XMLDocument.XMLDoc) As System.Int32 Implements ISH.XMLStructure.IElementsDataProvider.PublishData
+        Public Function PublishData(ByVal Doc As TORTERIO.XMLStructure.XMLDocument.XMLDoc) As System.Int32 Implements TORTERIO.XMLStructure.IElementsDataProvider.PublishData
 
         End Function
         ''' <summary>
@@ -272,29 +272,29 @@ Namespace Flaechenmanagement
 
 #End Region
 
-        Public Function QueryData(ByVal Doc As ISH.XMLStructure.XMLDocument.XMLDoc) As Object Implements ISH.XMLStructure.IElementsDataProvider.QueryData
+        Public Function QueryData(ByVal Doc As TORTERIO.XMLStructure.XMLDocument.XMLDoc) As Object Implements TORTERIO.XMLStructure.IElementsDataProvider.QueryData
 
         End Function
 
-        ReadOnly Property SupportsPublishDataByData() As Boolean Implements ISH.XMLStructure.IElementsDataProvider.SupportsPublishDataByData
+        ReadOnly Property SupportsPublishDataByData() As Boolean Implements TORTERIO.XMLStructure.IElementsDataProvider.SupportsPublishDataByData
             Get
                 Return False
             End Get
         End Property
 
-        ReadOnly Property SupportsPublishDataByDoc() As Boolean Implements ISH.XMLStructure.IElementsDataProvider.SupportsPublishDataByDoc
+        ReadOnly Property SupportsPublishDataByDoc() As Boolean Implements TORTERIO.XMLStructure.IElementsDataProvider.SupportsPublishDataByDoc
             Get
                 Return True
             End Get
         End Property
 
-        ReadOnly Property SupportsPulishAll() As Boolean Implements ISH.XMLStructure.IElementsDataProvider.SupportsPulishAll
+        ReadOnly Property SupportsPulishAll() As Boolean Implements TORTERIO.XMLStructure.IElementsDataProvider.SupportsPulishAll
             Get
                 Return True
             End Get
         End Property
 
-        ReadOnly Property SupportsQuery() As Boolean Implements ISH.XMLStructure.IElementsDataProvider.SupportsQuery
+        ReadOnly Property SupportsQuery() As Boolean Implements TORTERIO.XMLStructure.IElementsDataProvider.SupportsQuery
             Get
                 Return False
             End Get

@@ -1,0 +1,111 @@
+' Stand-in for the host program's shared parts (logging, theming, help, session, grid, plan keys),
+' which can't be had here.
+Imports TORTERIO.XMLStructure.XMLDocument
+Imports TORTERIO.TORTERIO2DEngine.TORTERIOGraphObjects
+
+Namespace TORTERIO
+
+    Public Class LogHandler
+        ''' <summary>What ShowError last showed; the host shows it in a message box.</summary>
+        Public Shared Property LastError As String
+        Public Shared Sub ShowError(source As Type, message As String, ex As Exception)
+            LastError = message
+            Console.Error.WriteLine(ex) : MsgBox(message & vbNewLine & If(ex Is Nothing, "", ex.Message), MsgBoxStyle.Critical, source.Name)
+        End Sub
+    End Class
+
+    Public Class TORTERIO_DataGridView
+        Inherits DataGridView
+    End Class
+
+End Namespace
+
+Namespace TORTERIO.TORTERIO_Theming
+    Public Class Theming
+        Public Shared ReadOnly Property CurrentTheme As New Theme
+    End Class
+
+    Public Class Theme
+        Public ReadOnly Property AccentColor As Color = Color.SteelBlue
+        Public ReadOnly Property TextColor As Color = Color.Black
+        Public ReadOnly Property InfoColor As Color = Color.LightYellow
+    End Class
+End Namespace
+
+Namespace TORTERIO.BLL
+
+    Public Class TORTERIOHelpProvider
+        Inherits HelpProvider
+        Public Sub InitializeHelpNamespaceFromType(type As Type)
+            HelpNamespace = type.Name & ".chm"
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace TORTERIO.BLL.Common
+
+    Public Class SessionService
+        Public Shared ReadOnly Values As New Dictionary(Of String, Object)
+        Public Shared Sub [Set](area As String, key As String, value As Object)
+            Values(area & "." & key) = value
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Keys of the current plan's rooms. An RKV id looks like A12345-000-100-001: the property is
+    ''' its first 6 characters, the floor its first 14, a room id is longer than 14.
+    ''' </summary>
+    Public Class ObjectKeyProvider
+        Public Enum GewerkIds
+            RoomEbene
+        End Enum
+
+        Private Shared Function Rooms(objects As IEnumerable) As List(Of String)
+            Dim result As New List(Of String)
+            If objects IsNot Nothing Then
+                For Each obj As ISHGBase In objects
+                    If obj.RKVId IsNot Nothing AndAlso obj.RKVId.Length > 14 Then result.Add(obj.RKVId)
+                Next
+            End If
+            Return result
+        End Function
+
+        Private Shared Function PlanRooms(doc As XMLDoc) As List(Of String)
+            If doc Is Nothing Then doc = XMLDoc.CurrentXMLDoc
+            Return Rooms(If(doc?.GraphDoc Is Nothing, Nothing, doc.GraphDoc.GraphObjects))
+        End Function
+
+        Private Shared Function SQLIn(ids As IEnumerable(Of String)) As String
+            Return String.Join(",", ids.Select(Function(id) "'" & id.Replace("'", "''") & "'"))
+        End Function
+
+        Public Shared Function GetFloorIds_FromROOMs_Arr(Optional doc As XMLDoc = Nothing) As String()
+            Return PlanRooms(doc).Select(Function(id) id.Substring(0, 14)).Distinct().ToArray()
+        End Function
+
+        Public Shared Function GetFloorIds_FromROOMs_SQLIn() As String
+            Return SQLIn(GetFloorIds_FromROOMs_Arr())
+        End Function
+
+        Public Shared Function GetLiegIds_FromROOMs_Arr() As String()
+            Return PlanRooms(Nothing).Select(Function(id) id.Substring(0, 6)).Distinct().ToArray()
+        End Function
+
+        Public Shared Function GetFromSelectionByGewerkId(gewerk As GewerkIds) As ArrayList
+            Dim result As New ArrayList
+            If XMLDoc.CurrentXMLDoc.GraphDoc IsNot Nothing Then
+                For Each obj As ISHGBase In XMLDoc.CurrentXMLDoc.GraphDoc.SelectedObjects
+                    If obj.RKVId IsNot Nothing AndAlso obj.RKVId.Length > 14 Then result.Add(obj)
+                Next
+            End If
+            Return result
+        End Function
+
+        ''' <summary>The selected rooms as a quoted list; the host's property filter is not applied here.</summary>
+        Public Shared Function GetRKVIds_FromCurrentSel_SQLIn(filter As String) As String
+            Return SQLIn(Rooms(GetFromSelectionByGewerkId(GewerkIds.RoomEbene)))
+        End Function
+    End Class
+
+End Namespace

@@ -1,0 +1,82 @@
+Imports System.Reflection
+Imports GarlaRen.Example
+
+''' <summary>Drives the example host as a user would and answers the windows the code opens.</summary>
+Friend Module Ui
+    Public Const Room1 As String = "A12345-000-100-001", Room2 As String = "A12345-000-100-002", Room3 As String = "A12345-000-100-003"
+
+    ''' <summary>The example host on a new database made from schema.sql and sample.sql.</summary>
+    Public Function StartHost(Optional readOnlyRights As Boolean = False) As HostForm
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        Dim host As New HostForm(IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_" & Guid.NewGuid().ToString("N") & ".db"), readOnlyRights)
+        Answering(Sub() host.Show())
+        Return host
+    End Function
+
+    ''' <summary>
+    ''' Runs the action; each modal window that opens meanwhile is recorded (a message box by its
+    ''' text) and answered in turn: a DialogResult closes it, a text clicks that button.
+    ''' </summary>
+    Public Function Answering(action As Action, ParamArray answers() As Object) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                If f Is Nothing Then Return
+                Dim text As Object = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)
+                seen.Add(If(text, f.Text).ToString())
+                Dim answer As Object = If(answers.Length = 0, DialogResult.OK, answers(Math.Min(seen.Count, answers.Length) - 1))
+                If TypeOf answer Is DialogResult Then f.DialogResult = CType(answer, DialogResult) Else Find(Of Button)(f, CStr(answer)).PerformClick()
+            End Sub
+        timer.Start()
+        Try
+            action()
+            Application.DoEvents()
+        Finally
+            timer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>A control by its name or its text.</summary>
+    Public Function Find(Of T As Control)(parent As Control, nameOrText As String) As T
+        Return AllControls(parent).OfType(Of T).First(Function(c) c.Name = nameOrText OrElse c.Text = nameOrText)
+    End Function
+
+    Private Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
+        For Each c As Control In parent.Controls
+            Yield c
+            For Each child In AllControls(c)
+                Yield child
+            Next
+        Next
+    End Function
+
+    Public Function Text(host As HostForm, name As String) As String
+        Return Find(Of Control)(host.Panel, name).Text
+    End Function
+
+    ''' <summary>Selects the rooms in the host's room list, which reports them to the panel.</summary>
+    Public Function SelectRooms(host As HostForm, ParamArray rkvIds() As String) As List(Of String)
+        Return Answering(Sub()
+                             host.RoomList.ClearSelected()
+                             For i As Integer = 0 To host.RoomList.Items.Count - 1
+                                 If rkvIds.Contains(host.RoomList.GetItemText(host.RoomList.Items(i))) Then host.RoomList.SetSelected(i, True)
+                             Next
+                         End Sub)
+    End Function
+
+    Public Function Query(host As HostForm, sql As String, ParamArray values() As Object) As DataTable
+        Return host.DataSource.RunQuery(sql, values)
+    End Function
+
+    ''' <summary>The properties the host got published for the room.</summary>
+    Public Function Published(host As HostForm, rkvId As String) As Dictionary(Of String, TORTERIO.PlugInLib.PropertyValue)
+        Dim data As Dictionary(Of Object, Object) = Nothing
+        If Not host.Manager.Published.TryGetValue("GarlaRen.DRARALIODataCollector", data) OrElse Not data.ContainsKey(rkvId) Then Return New Dictionary(Of String, TORTERIO.PlugInLib.PropertyValue)
+        Return CType(data(rkvId), Dictionary(Of String, TORTERIO.PlugInLib.PropertyValue))
+    End Function
+End Module
