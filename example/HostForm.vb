@@ -37,6 +37,12 @@ Public Class HostForm
     Public Sub New(dbPath As String, readOnlyRights As Boolean)
         Text = "Beispiel-Host: Flächenmanagement"
         Size = New Size(1000, 860)
+        ' Mono writes user settings that still hold their defaults back as empty text and reads them so at
+        ' the next start: the host clears the plug-in's saved user settings before the plug-in reads them.
+        Dim appData As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
+        For Each userConfig As String In If(IO.Directory.Exists(appData), IO.Directory.GetDirectories(appData), {}).SelectMany(Function(d) IO.Directory.GetDirectories(d)).Select(Function(d) IO.Path.Combine(d, "user.config"))
+            If IO.File.Exists(userConfig) AndAlso IO.File.ReadAllText(userConfig).Contains("GarlaRen.My.MySettings") Then IO.File.Delete(userConfig)
+        Next
         If Not IO.File.Exists(dbPath) Then CreateDatabase(dbPath)
         DataSource = New TORTERIODataSource(dbPath)
         XMLProject.ActiveProject = New XMLProject

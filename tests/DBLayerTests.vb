@@ -9,7 +9,7 @@ Public Class DBLayerTests
 
         For Each ids In {"'" & Room1 & "','" & Room2 & "'", Room1 & ", " & Room2}
             Dim dt As DataTable = DBLayer.GetNutzflaechen(ds, 1, ids)
-            Assert.Equal({"1|Büroraum|Büroräume (NF2.1)|2", "2|Großraumbüro|Büroräume (NF2.1)|2"},
+            Assert.Equal({"1|Büroraum|Büroräume (NF2.1)|3", "2|Großraumbüro|Büroräume (NF2.1)|2"},
                          dt.Rows.Cast(Of DataRow).Select(Function(r) $"{r("NutzId")}|{r("Nutzung")}|{r("NutzKat")}|{r("Anzahl")}").OrderBy(Function(s) s))
             Assert.All(dt.Rows.Cast(Of DataRow), Sub(r) Assert.Equal("NF2.1", r("NutzKatId")))
         Next

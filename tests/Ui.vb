@@ -34,7 +34,10 @@ Friend Module Ui
         timer.Start()
         Try
             action()
-            Application.DoEvents()
+            For i As Integer = 1 To 10
+                Application.DoEvents()
+                Threading.Thread.Sleep(5)
+            Next
         Finally
             timer.Dispose()
         End Try
@@ -64,9 +67,28 @@ Friend Module Ui
         Return Answering(Sub()
                              host.RoomList.ClearSelected()
                              For i As Integer = 0 To host.RoomList.Items.Count - 1
-                                 If rkvIds.Contains(host.RoomList.GetItemText(host.RoomList.Items(i))) Then host.RoomList.SetSelected(i, True)
+                                 host.RoomList.SetSelected(i, rkvIds.Contains(host.RoomList.GetItemText(host.RoomList.Items(i))))
                              Next
                          End Sub)
+    End Function
+
+    Public Function Click(host As HostForm, button As String, ParamArray answers() As Object) As List(Of String)
+        Return Answering(Sub() Find(Of Button)(host.Panel, button).PerformClick(), answers)
+    End Function
+
+    Public Function Pick(host As HostForm, combo As String, value As Object, ParamArray answers() As Object) As List(Of String)
+        Return Answering(Sub() Find(Of ComboBox)(host.Panel, combo).SelectedValue = value, answers)
+    End Function
+
+    ''' <summary>A click on a cell of a grid, as the mouse gives it.</summary>
+    Public Sub ClickCell(grid As DataGridView, row As Integer)
+        Answering(Sub() GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(0, row)}))
+    End Sub
+
+    ''' <summary>The plug-in's user setting (My.Settings).</summary>
+    Public Function Setting(name As String) As Object
+        Dim settings As Type = GetType(FLMain).Assembly.GetType("GarlaRen.My.MySettings")
+        Return settings.GetProperty(name).GetValue(settings.GetProperty("Default").GetValue(Nothing))
     End Function
 
     Public Function Query(host As HostForm, sql As String, ParamArray values() As Object) As DataTable
