@@ -36,7 +36,7 @@ Public Class HostForm
 
     Public Sub New(dbPath As String, readOnlyRights As Boolean)
         Text = "Beispiel-Host: Flächenmanagement"
-        Size = New Size(1000, 860)
+        Size = New Size(1100, 860)
         ' Mono writes user settings that still hold their defaults back as empty text and reads them so at
         ' the next start: the host clears the plug-in's saved user settings before the plug-in reads them.
         Dim appData As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
@@ -73,7 +73,7 @@ Public Class HostForm
         split.Panel1.Controls.AddRange({RoomList, PropertyView, bar})
         split.Panel2.Controls.Add(DockContent)
         Controls.Add(split)
-        split.SplitterDistance = 330
+        split.SplitterDistance = 420
 
         AddHandler RoomList.SelectedIndexChanged, AddressOf ReportSelection
         AddHandler Manager.InformationPublished, Sub() ShowProperties()

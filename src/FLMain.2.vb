@@ -503,7 +503,7 @@ Partial Public Class FLMain
                 Next
             End If
 
-            If Not arrRKVIds Is Nothing AndAlso arrRKVIds.Length > 0 Then
+            If Not arrRKVIds Is Nothing AndAlso arrRKVIds.Length > 0 AndAlso arrRKVIds(0) <> String.Empty Then
 
                 Dim pathParam As String = TORTERIO.PlugInLib.PlugInManager.ReportsPath
 

@@ -6,11 +6,10 @@ Imports TORTERIO.TORTERIO2DEngine.TORTERIOGraphObjects
 Namespace TORTERIO
 
     Public Class LogHandler
-        ''' <summary>What ShowError last showed; the host shows it in a message box.</summary>
-        Public Shared Property LastError As String
+        ''' <summary>Logs the error to the standard error and shows its message.</summary>
         Public Shared Sub ShowError(source As Type, message As String, ex As Exception)
-            LastError = message
-            Console.Error.WriteLine(ex) : MsgBox(message & vbNewLine & If(ex Is Nothing, "", ex.Message), MsgBoxStyle.Critical, source.Name)
+            Console.Error.WriteLine(message & " " & ex?.ToString())
+            MsgBox(message & vbNewLine & If(ex Is Nothing, "", ex.Message), MsgBoxStyle.Critical, source.Name)
         End Sub
     End Class
 

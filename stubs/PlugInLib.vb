@@ -55,7 +55,6 @@ Namespace TORTERIO.PlugInLib
         Public ReadOnly Notices As New List(Of String)
         Public ReadOnly HelpRequests As New List(Of String)
         Public Event InformationPublished As EventHandler
-        Public RefreshCount As Integer
 
         Public Sub PublishInformation(target As String, source As String, key As Object, data As Object)
             If key Is Nothing Then
@@ -67,8 +66,8 @@ Namespace TORTERIO.PlugInLib
             RaiseEvent InformationPublished(Me, EventArgs.Empty)
         End Sub
 
+        ''' <summary>The host redraws its plan view; the stand-in has none.</summary>
         Public Sub RefreshDWFView()
-            RefreshCount += 1
         End Sub
 
         Public Sub ShowHelp(control As Control, url As String)

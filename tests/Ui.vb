@@ -27,9 +27,15 @@ Friend Module Ui
                 Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
                 If f Is Nothing Then Return
                 Dim text As Object = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)
-                seen.Add(If(text, f.Text).ToString())
+                seen.Add(If(text, String.Join(vbLf, {f.Text}.Concat(AllControls(f).OfType(Of TextBox).Select(Function(t) t.Text)))).ToString())
                 Dim answer As Object = If(answers.Length = 0, DialogResult.OK, answers(Math.Min(seen.Count, answers.Length) - 1))
-                If TypeOf answer Is DialogResult Then f.DialogResult = CType(answer, DialogResult) Else Find(Of Button)(f, CStr(answer)).PerformClick()
+                If TypeOf answer Is DialogResult Then
+                    f.DialogResult = CType(answer, DialogResult)
+                ElseIf TypeOf answer Is Action(Of Form) Then
+                    CType(answer, Action(Of Form))(f)
+                Else
+                    Find(Of Button)(f, CStr(answer)).PerformClick()
+                End If
             End Sub
         timer.Start()
         Try
@@ -42,6 +48,11 @@ Friend Module Ui
             timer.Dispose()
         End Try
         Return seen
+    End Function
+
+    ''' <summary>The report windows that are open.</summary>
+    Public Function ReportWindows() As List(Of TORTERIO.BLL.DRARALIO.FReports)
+        Return Application.OpenForms.OfType(Of TORTERIO.BLL.DRARALIO.FReports).ToList()
     End Function
 
     ''' <summary>A control by its name or its text.</summary>
