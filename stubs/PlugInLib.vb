@@ -7,22 +7,16 @@ Namespace TORTERIO.PlugInLib
     <AttributeUsage(AttributeTargets.Class)>
     Public Class PlugInInfoAttribute
         Inherits Attribute
-        Public ReadOnly Name As String, Caption As String
         Public Sub New(name As String, visible As Boolean, caption As String, Optional web As Boolean = False, Optional group As String = "", Optional dockable As Boolean = True)
-            Me.Name = name
-            Me.Caption = caption
         End Sub
     End Class
 
     <AttributeUsage(AttributeTargets.Class)>
     Public Class SecurityInfoAttribute
         Inherits Attribute
-        Public ReadOnly Name As String
         Public Sub New(name As String)
-            Me.Name = name
         End Sub
         Public Sub New(inherited As Boolean, name As String)
-            Me.Name = name
         End Sub
     End Class
 
@@ -39,10 +33,9 @@ Namespace TORTERIO.PlugInLib
     End Class
 
     Public Class PropertyValue
-        Public ReadOnly Name As String, Value As Object, DisplayName As String, Category As String, Description As String, TypeName As String
+        Public ReadOnly Name As String, Value As Object, DisplayName As String
         Public Sub New(name As String, value As Object, displayName As String, category As String, description As String, typeName As String)
             Me.Name = name : Me.Value = value : Me.DisplayName = displayName
-            Me.Category = category : Me.Description = description : Me.TypeName = typeName
         End Sub
     End Class
 

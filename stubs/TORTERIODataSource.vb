@@ -75,7 +75,7 @@ Namespace TORTERIO.XMLStructure
         ''' SQL Server to SQLite: "select [distinct] top N" becomes a closing "limit N", a + beside a
         ''' string literal becomes ||, GETDATE() the local time. Text inside literals stays.
         ''' </summary>
-        Public Shared Function ToSqlite(sql As String) As String
+        Private Shared Function ToSqlite(sql As String) As String
             Dim top As Match = Regex.Match(sql, "^(\s*select\s+(?:distinct\s+)?)top\s+(\d+)\s+", RegexOptions.IgnoreCase)
             If top.Success Then sql = top.Groups(1).Value & sql.Substring(top.Length).TrimEnd() & " limit " & top.Groups(2).Value
             Dim result As New StringBuilder
