@@ -164,10 +164,7 @@ Namespace TORTERIO.BLL
 
     Public Class FMRaum
         Public Shared Function GetRoomsFromCurrentPlanToString(info As Doku360Info) As String
-            Dim doc = TORTERIO.XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc
-            If doc.GraphDoc Is Nothing Then Return ""
-            Return String.Join(",", doc.GraphDoc.GraphObjects.Cast(Of TORTERIO.TORTERIO2DEngine.TORTERIOGraphObjects.ISHGBase).
-                               Where(Function(o) o.RKVId.Length > 14).Select(Function(o) "'" & o.RKVId.Replace("'", "''") & "'"))
+            Return Common.ObjectKeyProvider.SQLIn(Common.ObjectKeyProvider.PlanRooms(Nothing))
         End Function
 
         ''' <summary>The rooms' data set "Raumbuch" with the table "Raume".</summary>

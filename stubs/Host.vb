@@ -60,22 +60,19 @@ Namespace TORTERIO.BLL.Common
             RoomEbene
         End Enum
 
-        Private Shared Function Rooms(objects As IEnumerable) As List(Of String)
-            Dim result As New List(Of String)
-            If objects IsNot Nothing Then
-                For Each obj As ISHGBase In objects
-                    If obj.RKVId IsNot Nothing AndAlso obj.RKVId.Length > 14 Then result.Add(obj.RKVId)
-                Next
-            End If
-            Return result
+        ''' <summary>The room objects among the given ones.</summary>
+        Private Shared Function RoomObjects(objects As IEnumerable) As List(Of ISHGBase)
+            If objects Is Nothing Then Return New List(Of ISHGBase)
+            Return objects.Cast(Of ISHGBase).Where(Function(o) o.RKVId IsNot Nothing AndAlso o.RKVId.Length > 14).ToList()
         End Function
 
-        Private Shared Function PlanRooms(doc As XMLDoc) As List(Of String)
+        ''' <summary>The RKV ids of the plan's rooms.</summary>
+        Friend Shared Function PlanRooms(doc As XMLDoc) As List(Of String)
             If doc Is Nothing Then doc = XMLDoc.CurrentXMLDoc
-            Return Rooms(If(doc?.GraphDoc Is Nothing, Nothing, doc.GraphDoc.GraphObjects))
+            Return RoomObjects(doc.GraphDoc?.GraphObjects).Select(Function(o) o.RKVId).ToList()
         End Function
 
-        Private Shared Function SQLIn(ids As IEnumerable(Of String)) As String
+        Friend Shared Function SQLIn(ids As IEnumerable(Of String)) As String
             Return String.Join(",", ids.Select(Function(id) "'" & id.Replace("'", "''") & "'"))
         End Function
 
@@ -92,18 +89,12 @@ Namespace TORTERIO.BLL.Common
         End Function
 
         Public Shared Function GetFromSelectionByGewerkId(gewerk As GewerkIds) As ArrayList
-            Dim result As New ArrayList
-            If XMLDoc.CurrentXMLDoc.GraphDoc IsNot Nothing Then
-                For Each obj As ISHGBase In XMLDoc.CurrentXMLDoc.GraphDoc.SelectedObjects
-                    If obj.RKVId IsNot Nothing AndAlso obj.RKVId.Length > 14 Then result.Add(obj)
-                Next
-            End If
-            Return result
+            Return New ArrayList(RoomObjects(XMLDoc.CurrentXMLDoc.GraphDoc?.SelectedObjects))
         End Function
 
         ''' <summary>The selected rooms as a quoted list; the host's property filter is not applied here.</summary>
         Public Shared Function GetRKVIds_FromCurrentSel_SQLIn(filter As String) As String
-            Return SQLIn(Rooms(GetFromSelectionByGewerkId(GewerkIds.RoomEbene)))
+            Return SQLIn(GetFromSelectionByGewerkId(GewerkIds.RoomEbene).Cast(Of ISHGBase).Select(Function(o) o.RKVId))
         End Function
     End Class
 
