@@ -518,9 +518,9 @@ Partial Public Class FLMain
                 AddHandler rep.UpdateReportDataSetEvent, AddressOf UpdateReportDataset
 
                 'SQLParameters
-                Dim gversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 1, arrRKVIds(0).Substring(0, 6))
-                Dim dversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 2, arrRKVIds(0).Substring(0, 6))
-                Dim kversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 4, arrRKVIds(0).Substring(0, 6))
+                Dim gversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 1, arrRKVIds(0).Substring(1, 6))
+                Dim dversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 2, arrRKVIds(0).Substring(1, 6))
+                Dim kversid As String = GetRelatedVersionsOrActual(Me.m_datasource, VersionID, 4, arrRKVIds(0).Substring(1, 6))
 
                 ' Starts with a space so the parameter is never empty when no Bestand version
                 ' exists. Otherwise it looks like " 4,7".

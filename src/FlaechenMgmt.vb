@@ -66,9 +66,9 @@ Public Class FlaechenMgmt
                 AddHandler frep.UpdateReportDataSetEvent, AddressOf Me.UpdateReportDataset
 
 
-                Dim lversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 1, lixegids(0).Substring(0, 6))
-                Dim dversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 2, lixegids(0).Substring(0, 6))
-                Dim kversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 4, lixegids(0).Substring(0, 6))
+                Dim lversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 1, lixegids(0).Substring(1, 6))
+                Dim dversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 2, lixegids(0).Substring(1, 6))
+                Dim kversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 4, lixegids(0).Substring(1, 6))
                 ' The value starts with a space, so with no matching rows the parameter is " ",
                 ' not empty. With ids 5 and 7 it is " 5,7".
                 Dim Alleversid As String = " "

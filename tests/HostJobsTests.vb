@@ -97,8 +97,9 @@ Public Class HostJobsTests
     <Fact>
     Public Sub ReportWindowGetsParametersAndItsEvents()
         Dim host = StartHost()
+        host.DataSource.ExcecuteNonQuery("insert into T_FM_VERSION values (41, 'Datennetz 2026', '', 2, 'A12345', 1), (42, 'Kosten 2026', '', 4, 'A12345', 1)")
         Dim first = OpenReport(host)
-        Assert.Equal({"10", "", "1", "", IO.Path.GetTempPath(), "1", "A12345", " 1"},
+        Assert.Equal({"10", "41", "1", "42", IO.Path.GetTempPath(), "1", "A12345", " 1"},
                      {"@gversid", "@dversid", "@flversid", "@kversid", "@TempPfad", "@flnormid", "@lixegid", "@AlleVersids"}.Select(Function(k) first.SQLParameters(k).ToString()))
         Assert.Equal("Normname=DIN 277", first.ReportParameters.Select(Function(p) p.Name & "=" & p.Value).Single())
         Assert.Equal({"'A12345-000-100'", "'A12345-000-200'"}, first.ObjectList)
@@ -215,9 +216,10 @@ Public Class HostJobsTests
         Dim host = StartHost()
         host.ReportVersion.Value = 2
         host.ReportNorm.Value = 2
+        host.DataSource.ExcecuteNonQuery("insert into T_FM_VERSION values (41, 'Datennetz 2026', '', 2, 'A12345', 1), (42, 'Kosten 2026', '', 4, 'A12345', 1)")
         Answering(Sub() host.ReportButton.PerformClick())
         Dim window = ReportWindows().Last()
-        Assert.Equal({"2", "2", "A12345"}, {"@flversid", "@flnormid", "@lixegid"}.Select(Function(k) window.SQLParameters(k).ToString()))
+        Assert.Equal({"10", "41", "42", "2", "2", "A12345"}, {"@gversid", "@dversid", "@kversid", "@flversid", "@flnormid", "@lixegid"}.Select(Function(k) window.SQLParameters(k).ToString()))
         Assert.Equal("Normname=GIF", window.ReportParameters.Select(Function(p) p.Name & "=" & p.Value).Single())
         Assert.Equal({2}, Geschossflaechen(window))
 
