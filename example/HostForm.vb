@@ -2,7 +2,6 @@
 ' the project with its data source, the user and the rights, the plan (one object per room), puts the
 ' real FLMain into a DockContent and reports the room list's selection to it.
 Imports DRARALIOSecure
-Imports Mono.Data.Sqlite
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.XMLStructure.XMLDocument
@@ -43,8 +42,9 @@ Public Class HostForm
         For Each userConfig As String In If(IO.Directory.Exists(appData), IO.Directory.GetDirectories(appData), {}).SelectMany(Function(d) IO.Directory.GetDirectories(d)).Select(Function(d) IO.Path.Combine(d, "user.config"))
             If IO.File.Exists(userConfig) AndAlso IO.File.ReadAllText(userConfig).Contains("GarlaRen.My.MySettings") Then IO.File.Delete(userConfig)
         Next
-        If Not IO.File.Exists(dbPath) Then CreateDatabase(dbPath)
+        Dim isNew As Boolean = Not IO.File.Exists(dbPath)
         DataSource = New TORTERIODataSource(dbPath)
+        If isNew Then DataSource.ExcecuteNonQuery(IO.File.ReadAllText(IO.Path.Combine(HomeDir, "schema.sql")) & IO.File.ReadAllText(IO.Path.Combine(HomeDir, "sample.sql")))
         XMLProject.ActiveProject = New XMLProject
         XMLProject.ActiveProject.DataSources(DataSourceName) = DataSource
         DRARALIOSecurityProvider.CurrentUser = New DRARALIOUser With {.ID = 1, .Name = "Demo"}
@@ -88,15 +88,6 @@ Public Class HostForm
         ReportSelection(Me, EventArgs.Empty)
     End Sub
 
-    Private Shared Sub CreateDatabase(dbPath As String)
-        Using conn As New SqliteConnection("Data Source=" & dbPath & ";Version=3"), cmd As SqliteCommand = conn.CreateCommand()
-            conn.Open()
-            cmd.CommandText = IO.File.ReadAllText(IO.Path.Combine(HomeDir, "schema.sql")) &
-                IO.File.ReadAllText(IO.Path.Combine(HomeDir, "sample.sql"))
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     ''' <summary>The plan: one object per room of the database.</summary>
     Private Sub OpenPlan()
         Dim graph As New GraphDocument
@@ -127,13 +118,18 @@ Public Class HostForm
         ShowProperties()
     End Sub
 
+    ''' <summary>The properties published for the room; none when nothing was published for it.</summary>
+    Public Function Properties(rkvId As String) As Dictionary(Of String, PropertyValue)
+        Dim published As Dictionary(Of Object, Object) = Nothing
+        If Not Manager.Published.TryGetValue("GarlaRen.DRARALIODataCollector", published) OrElse Not published.ContainsKey(rkvId) Then Return New Dictionary(Of String, PropertyValue)
+        Return CType(published(rkvId), Dictionary(Of String, PropertyValue))
+    End Function
+
     ''' <summary>The properties published for the first selected room.</summary>
     Private Sub ShowProperties()
         PropertyView.Items.Clear()
-        Dim published As Dictionary(Of Object, Object) = Nothing
-        If RoomList.SelectedItem Is Nothing OrElse Not Manager.Published.TryGetValue("GarlaRen.DRARALIODataCollector", published) OrElse
-            Not published.ContainsKey(CType(RoomList.SelectedItem, ISHGBase).RKVId) Then Return
-        For Each p As PropertyValue In CType(published(CType(RoomList.SelectedItem, ISHGBase).RKVId), Dictionary(Of String, PropertyValue)).Values
+        If RoomList.SelectedItem Is Nothing Then Return
+        For Each p As PropertyValue In Properties(CType(RoomList.SelectedItem, ISHGBase).RKVId).Values
             PropertyView.Items.Add(New ListViewItem({p.DisplayName, CStr(p.Value)}))
         Next
     End Sub

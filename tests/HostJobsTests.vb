@@ -25,6 +25,11 @@ Public Class HostJobsTests
         Return CType(window.Result.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("normID"))).ToArray()
     End Function
 
+    ''' <summary>The Word reports written so far.</summary>
+    Private Shared Function WordFiles() As String()
+        Return IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Raumbuch_*.docx")
+    End Function
+
     Private Shared Sub EmptyPlan()
         XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects.Clear()
     End Sub
@@ -125,9 +130,9 @@ Public Class HostJobsTests
     Public Sub ReportsWriteWordAndExcelFiles()
         Dim host = StartHost()
         Dim window = OpenReport(host)
-        Dim before = IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Raumbuch_*.docx")
+        Dim before = WordFiles()
         Assert.Equal({"Möchten Sie den Bericht öffnen?"}, Report(window, "Word"))
-        Dim word As String = IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Raumbuch_*.docx").Except(before).Single()
+        Dim word As String = WordFiles().Except(before).Single()
         Assert.Equal(9, IO.File.ReadAllLines(word).Length)
         IO.File.Delete(word)
 
@@ -175,7 +180,7 @@ Public Class HostJobsTests
         Answering(Sub() host.ReopenButton.PerformClick())
         Assert.False(Find(Of Button)(host.Panel, "cmdVersionsvergleich").Visible)
         Assert.Equal(3, Find(Of ComboBox)(host.Panel, "cmbVersion").Items.Count)
-        Assert.Equal("Lagerraum (NF4)", Published(host, Ui.Room1)("FLNutz").Value)
+        Assert.Equal("Lagerraum (NF4)", host.Properties(Ui.Room1)("FLNutz").Value)
         Assert.Equal({"'A12345-000-100'"}, window.ObjectList)
         SelectRooms(host, Ui.Room2)
         Assert.Equal("'" & Ui.Room2 & "'", window.SelectedObjects)
@@ -188,14 +193,14 @@ Public Class HostJobsTests
         host.Manager.Published.Clear()
         host.Manager.Notices.Clear()
         host.Manager.ElementsDataProviders("FLManData").PublishAll(XMLDoc.CurrentXMLDoc)
-        Dim office = Published(host, "A12345-000-200-001")
+        Dim office = host.Properties("A12345-000-200-001")
         Assert.Equal({"Großraumbüro (NF2.1)", "Büroräume (NF2.1)", "Großraumbüro (2.2)", "0", "2026-11-04 14:30:00", "Bestand 2026", "1", "Nutzungsfläche", "Büroräume", "NF2.1"},
                      {"FLNutz", "FLNutzKat", "FLNutzMitCode", "FLMietflaeche", "FLDate", "FLVersion", "FLVersID", "FLNUTZKAT_TEXT1", "FLNUTZKAT_TEXT3", "flnutz_kat_eb3"}.Select(Function(k) office(k).Value.ToString()))
         Assert.False(office.ContainsKey("FLNUTZKAT_TEXT4"))
-        Dim hall = Published(host, "A12345-000-100-004")
+        Dim hall = host.Properties("A12345-000-100-004")
         Assert.Equal("Verkehrsfläche", hall("FLNUTZKAT_TEXT1").Value)
         Assert.False(hall.ContainsKey("FLNUTZKAT_TEXT2"))
-        Assert.Equal({"Bauteil A", "Mieter Müller", "18.5"}, {"FLBTTEXT", "FLKommentar", "FLMietflaeche"}.Select(Function(k) Published(host, Ui.Room1)(k).Value.ToString()))
+        Assert.Equal({"Bauteil A", "Mieter Müller", "18.5"}, {"FLBTTEXT", "FLKommentar", "FLMietflaeche"}.Select(Function(k) host.Properties(Ui.Room1)(k).Value.ToString()))
         Assert.Contains("Eigenschaftenfärbung:FLMan", host.Manager.Notices)
         Assert.Contains("Beschriften:FLMan", host.Manager.Notices)
     End Sub
@@ -225,9 +230,9 @@ Public Class HostJobsTests
 
         Assert.Equal({"Möchten Sie den Bericht öffnen?"}, Report(window, "Excel"))
         Assert.True(IO.File.Exists(IO.Path.Combine(IO.Path.GetTempPath(), "Raumliste.xlsx")))
-        Dim before = IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Raumbuch_*.docx")
+        Dim before = WordFiles()
         Assert.Equal({"Möchten Sie den Bericht öffnen?"}, Report(window, "Word"))
-        For Each word In IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Raumbuch_*.docx").Except(before)
+        For Each word In WordFiles().Except(before)
             IO.File.Delete(word)
         Next
     End Sub

@@ -21,7 +21,7 @@ Public Class PanelTests
         Assert.Equal({"Bestand 2026 (Bestand)", "Planung 2027"}, Items(host, "cmbVersion"))
         Assert.Equal("Bestand 2026 (Bestand)", Text(host, "cmbVersion"))
         Assert.Equal("Flächenmanagement", Find(Of TORTERIO.PlugInLib.ucHeader)(host.Panel, "").Title)
-        Assert.Equal("Büroraum (NF2.1)", Published(host, Room1)("FLNutz").Value)
+        Assert.Equal("Büroraum (NF2.1)", host.Properties(Room1)("FLNutz").Value)
         Assert.True(Find(Of Label)(host.Panel, "lblNotSelected").Visible)
     End Sub
 
@@ -88,8 +88,8 @@ Public Class PanelTests
         Assert.Equal({"Bitte auswählen...", "Alle Anzeigen", "Mietfläche (G1)", "Keine Mietfläche (G2)"}, Items(host, "cmbFLNutzKAT"))
         Assert.Equal("2", Setting("Norm"))
         Assert.Equal(2, TORTERIO.BLL.Common.SessionService.Values("FLMAN.FLMan_SelectedNorm"))
-        Assert.Empty(Published(host, Room1))
-        Assert.Equal("1", Published(host, "A12345-000-200-002")("FLVersID").Value)
+        Assert.Empty(host.Properties(Room1))
+        Assert.Equal("1", host.Properties("A12345-000-200-002")("FLVersID").Value)
     End Sub
 
     ' J4
@@ -129,7 +129,7 @@ Public Class PanelTests
         Assert.Equal({2, 2}, {Assignment(host, Room3, 1), Assignment(host, "A12345-000-200-003", 1)})
         Assert.Equal("Großraumbüro (2.2) (NF2.1)", Text(host, "txtFLNutz"))
         Assert.Equal(Now.ToString("yyyy-MM-dd HH:mm"), Text(host, "txtDatum").Substring(0, 16))
-        Assert.Equal("Großraumbüro (NF2.1)", Published(host, "A12345-000-200-003")("FLNutz").Value)
+        Assert.Equal("Großraumbüro (NF2.1)", host.Properties("A12345-000-200-003")("FLNutz").Value)
         Dim history = Find(Of DataGridView)(host.Panel, "dgvHistory")
         Assert.Equal("Großraumbüro", history.Rows(0).Cells("colNutz").Value)
         Assert.NotEqual(0, Find(Of DataGridView)(host.Panel, "dgvNutz").Rows.Count)
@@ -225,7 +225,7 @@ Public Class PanelTests
         Assert.Equal({"Bauteil C", "Bauteil C"}, Query(host, "select BTTEXT from T_FM_FLMAN_ZUSATZ where RKV_ID in (@p0) and VersionID = 1", {Room3, "A12345-000-200-004"}.ToList()).Rows.Cast(Of DataRow).Select(Function(r) r(0)))
         Assert.Equal("Bauteil C", Query(host, "select BAUTEIL from QRR_RAUM where RKV_ID = @p0", Room3).Rows(0)(0))
         Assert.Equal("Bauteil C", Text(host, "tbBauteil"))
-        Assert.Equal("Bauteil C", Published(host, Room3)("FLBTTEXT").Value)
+        Assert.Equal("Bauteil C", host.Properties(Room3)("FLBTTEXT").Value)
     End Sub
 
     ' J11
@@ -248,8 +248,8 @@ Public Class PanelTests
         SelectRooms(host, Room1)
         Pick(host, "cmbVersion", 2)
         Assert.Equal(2, Setting("FVersion"))
-        Assert.Equal("Großraumbüro (NF2.1)", Published(host, Room1)("FLNutz").Value)
-        Assert.Equal("2", Published(host, Room1)("FLVersID").Value)
+        Assert.Equal("Großraumbüro (NF2.1)", host.Properties(Room1)("FLNutz").Value)
+        Assert.Equal("2", host.Properties(Room1)("FLVersID").Value)
         Assert.Equal({"Großraumbüro (NF2.1)", "", ""}, {Text(host, "txtFLNutz"), Text(host, "tbBauteil"), Text(host, "CBFLKommentar")})
         Assert.Equal(CheckState.Indeterminate, Find(Of CheckBox)(host.Panel, "chkMietflaeche").CheckState)
     End Sub

@@ -105,11 +105,4 @@ Friend Module Ui
     Public Function Query(host As HostForm, sql As String, ParamArray values() As Object) As DataTable
         Return host.DataSource.RunQuery(sql, values)
     End Function
-
-    ''' <summary>The properties the host got published for the room.</summary>
-    Public Function Published(host As HostForm, rkvId As String) As Dictionary(Of String, TORTERIO.PlugInLib.PropertyValue)
-        Dim data As Dictionary(Of Object, Object) = Nothing
-        If Not host.Manager.Published.TryGetValue("GarlaRen.DRARALIODataCollector", data) OrElse Not data.ContainsKey(rkvId) Then Return New Dictionary(Of String, TORTERIO.PlugInLib.PropertyValue)
-        Return CType(data(rkvId), Dictionary(Of String, TORTERIO.PlugInLib.PropertyValue))
-    End Function
 End Module
