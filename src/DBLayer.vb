@@ -110,26 +110,27 @@ Public Class DBLayer
     End Function
 
     ''' <summary>
-    ''' Changes only rooms that already have a row for this version; failures are ignored.
+    ''' Changes only rooms that already have a row for this version; failures are logged and shown.
     ''' </summary>
     Public Shared Sub Vermietet_changed_update(ds As TORTERIODataSource, rkvids As String, versionID As String, value As String)
         Try
             Dim strSQL As String = "UPDATE T_FM_FLMAN_ZUSATZ SET VERMIETET = '" & SqlText(value) & "' WHERE RKV_ID in (" & SqlList(rkvids) & ") AND VersionID = '" & SqlText(versionID) & "'"
             ds.RunQuery(strSQL)
         Catch ex As Exception
+            TORTERIO.LogHandler.ShowError(GetType(DBLayer), "Fehler beim Speichern des Vermietet-Status " & ex.Message, ex)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Handles one room per call and records the current user and the current time as its string
-    ''' form.
+    ''' Handles one room per call and records the current user and the database's current time.
     ''' </summary>
     Public Shared Sub vermietet_changed_insert(ds As TORTERIODataSource, rkvid As String, versionID As String, value As String)
         Try
             Dim strSQL As String = "Insert INTO T_FM_FLMAN_ZUSATZ(VERMIETET,RKV_ID,VersionID,CHUID,CHDAT) VALUES('" & SqlText(value) & "','" & SqlText(rkvid) & "','" & SqlText(versionID) & "','" &
-                                                   DRARALIOSecurityProvider.CurrentUser.ID & "','" & Now & "')"
+                                                   DRARALIOSecurityProvider.CurrentUser.ID & "',GETDATE())"
             ds.RunQuery(strSQL)
         Catch ex As Exception
+            TORTERIO.LogHandler.ShowError(GetType(DBLayer), "Fehler beim Speichern des Vermietet-Status " & ex.Message, ex)
         End Try
     End Sub
 

@@ -392,7 +392,7 @@ Partial Public Class FLMain
                 SelectedGraphElementsChanged(Nothing)
             End If
         Catch ex As Exception
-            ' Errors are dropped without a message.
+            TORTERIO.LogHandler.ShowError(GetType(FLMain), "Fehler beim Wechsel der Flächennorm " & ex.Message, ex)
             Return
         End Try
     End Sub

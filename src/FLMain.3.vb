@@ -33,7 +33,7 @@ Partial Public Class FLMain
             If e.ReportType = UpdateReportDataSetEventArgs.ReportTypes.Word Then
                 Using ReportSet As DataSet = FMRaum.GetRoomUniverse(m_datasource, FMRaum.GetRoomsFromCurrentPlanToString(New Doku360Info))
                     If ReportSet IsNot Nothing AndAlso ReportSet.Tables.Count > 0 AndAlso ReportSet.Tables.Contains("Raume") Then
-                        Dim OutputFilePath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), e.ReportName & "_" & Now.ToString("yyyyMMddhhmmss") & ".docx")
+                        Dim OutputFilePath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), e.ReportName & "_" & Now.ToString("yyyyMMddHHmmss") & ".docx")
 
                         'Und natürlich speichern
                         Report.Word.NewWordFromTemplate(m_datasource, e.ReportPath, OutputFilePath, ReportSet.Tables("Raume"))
@@ -95,7 +95,7 @@ Partial Public Class FLMain
             End If
 
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(FLMain), "Fehler beim Erstellen des Berichts " & ex.Message, ex)
         End Try
     End Sub
 
@@ -264,6 +264,7 @@ Partial Public Class FLMain
             End With
 
             frmVers.ShowDialog(Me)
+            frmVers.Dispose()
             ' The combo is refilled after the dialog because versions may have been added or
             ' deleted there.
             FillVersCombo()
@@ -306,8 +307,8 @@ Partial Public Class FLMain
 
     Private Sub cmdBauteil_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBauteil.Click
 
-        ' The first failing room ends the loop. Rooms saved before it stay saved, and no message
-        ' is shown.
+        ' The first failing room ends the loop. Rooms saved before it stay saved, and the error is
+        ' shown.
         Try
 
             ' Each room is saved twice: once without a version and once with the current version
@@ -325,6 +326,7 @@ Partial Public Class FLMain
 
             MsgBox("Bauteilzuweisung erfolgreich gespeichert!", MsgBoxStyle.Information, "Bauteilzuweisung...")
         Catch ex As Exception
+            TORTERIO.LogHandler.ShowError(GetType(FLMain), "Fehler beim Speichern der Bauteilzuweisung " & ex.Message, ex)
         End Try
     End Sub
 
@@ -496,7 +498,7 @@ Partial Public Class FLMain
             MsgBox("Erfolgreich gespeichert!")
 
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(FLMain), "Fehler beim Speichern der Mietfläche " & ex.Message, ex)
         End Try
     End Sub
 

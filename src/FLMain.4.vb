@@ -35,7 +35,7 @@ Partial Public Class FLMain
             End If
 
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(FLMain), "Fehler beim Speichern der Mietfläche " & ex.Message, ex)
         End Try
 
     End Sub
@@ -72,8 +72,7 @@ Partial Public Class FLMain
             LoadCBLFKommentar()
             MsgBox("Alle Daten wurden erfolgreich gespeichert!", vbInformation, "Bauteilzuweisung...")
         Catch ex As Exception
-
-
+            TORTERIO.LogHandler.ShowError(GetType(FLMain), "Fehler beim Speichern " & ex.Message, ex)
         End Try
     End Sub
     ' Methode um zu überprüfen ob man den Kommentartext überschreibt
@@ -164,7 +163,9 @@ Partial Public Class FLMain
         If tblKommen.Rows.Count > 0 Then
             If tselectedrooms = tblKommen.Rows.Count Then
                 Dim lstText As List(Of String) = New List(Of String)
-                Dim rwkommen As DataRow = tblKommen.Rows(0)
+                ' The first non-null comment is the reference, wherever it stands.
+                Dim withText As DataRow() = tblKommen.Select("VERMIETET_KOMMENTAR IS NOT NULL")
+                Dim rwkommen As DataRow = If(withText.Length > 0, withText(0), tblKommen.Rows(0))
                 If Not IsDBNull(rwkommen("VERMIETET_KOMMENTAR")) Then
                     lstText.Add(rwkommen("VERMIETET_KOMMENTAR"))
                     CBFLKommentar.Text = rwkommen("VERMIETET_KOMMENTAR")
@@ -209,10 +210,11 @@ Partial Public Class FLMain
 
         ' This needs at least one row. With zero rooms and no rows none of the checks above
         ' return, and Rows(0) throws.
-        Dim tmpValue As Object = tbl.Rows(0)("VERMIETET")
+        ' A null VERMIETET reads as "", which matches no case below.
+        Dim tmpValue As Object = tbl.Rows(0)("VERMIETET").ToString
         Dim tmpDifferent As Boolean = False
         For Each dr As DataRow In tbl.Rows
-            If dr("VERMIETET") <> tmpValue Then
+            If dr("VERMIETET").ToString <> tmpValue Then
                 chkMietflaeche.CheckState = Windows.Forms.CheckState.Indeterminate
                 tmpDifferent = True
                 Exit For
@@ -229,7 +231,7 @@ Partial Public Class FLMain
                     chkMietflaeche.CheckState = Windows.Forms.CheckState.Checked
                     Return
                 Case "Indeterminate"
-                    chkMietflaeche.Checked = True
+                    chkMietflaeche.CheckState = Windows.Forms.CheckState.Indeterminate
                     Return
             End Select
         End If

@@ -103,7 +103,7 @@ Partial Class FLMain
             dgvHistory.AutoGenerateColumns = False
             ' Loads the rental state, component text and comment for whichever version the combo
             ' has selected after FillVersCombo.
-            Getitems(CStr(cmbVersion.SelectedItem("ID")))
+            Getitems(CStr(VersionID))
             ' Rows 1 to 4 of the layout start collapsed to zero height.
             TableLayoutPanel1.RowStyles(1).Height = 0
             TableLayoutPanel1.RowStyles(2).Height = 0
@@ -144,11 +144,11 @@ Partial Class FLMain
                         tbBauteil.Text = CStr(row("BTTEXT"))
                     End If
                     tbBauteilSave.Clear()
-                    ' VERMIETET holds the CheckState names as text. Any other stored text gives
-                    ' Indeterminate.
-                    If row("VERMIETET") = "Checked" Then
+                    ' VERMIETET holds the CheckState names as text. Any other stored text, or none,
+                    ' gives Indeterminate.
+                    If row("VERMIETET").ToString = "Checked" Then
                         chkMietflaeche.CheckState = CheckState.Checked
-                    ElseIf row("VERMIETET") = "Unchecked" Then
+                    ElseIf row("VERMIETET").ToString = "Unchecked" Then
                         chkMietflaeche.CheckState = CheckState.Unchecked
                     Else
                         chkMietflaeche.CheckState = CheckState.Indeterminate

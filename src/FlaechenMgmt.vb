@@ -34,8 +34,8 @@ Public Class FlaechenMgmt
             Dim versID As Integer = e.VersionID
 
             Dim Normname As String = FMFlaechenLayer.GetNormText(Me.m_ds, e.SecondaryID)
-            ' The norm id is kept for UpdateReportDataset, which stamps it into the
-            ' Geschossflaechen rows later.
+            ' The norm id goes into the window's @flnormid, which UpdateReportDataset stamps into
+            ' its Geschossflaechen rows later.
             m_NormID = e.SecondaryID
 
             If RKVIDs = String.Empty AndAlso XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc IsNot Nothing AndAlso XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects.Count > 0 Then
@@ -115,7 +115,7 @@ Public Class FlaechenMgmt
             If CInt(e.ReportType) = 2 Then
                 Using ds As DataSet = FMRaum.GetRoomUniverse(Me.m_ds, FMRaum.GetRoomsFromCurrentPlanToString(New Doku360Info()))
                     If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables.Contains("Raume") Then
-                        Dim outPath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), e.ReportName & "_" & DateAndTime.Now.ToString("yyyyMMddhhmmss") & ".docx")
+                        Dim outPath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), e.ReportName & "_" & DateAndTime.Now.ToString("yyyyMMddHHmmss") & ".docx")
 
                         TORTERIO.BLL.Report.Word.NewWordFromTemplate(Me.m_ds, e.ReportPath, outPath, ds.Tables("Raume"))
 
@@ -171,15 +171,16 @@ Public Class FlaechenMgmt
             End If
 
             ' This branch is reached only for report types other than 2 and 3. The copy leaves
-            ' e.Data unchanged, and every row gets the norm id of the most recent Reports_Click.
+            ' e.Data unchanged, and every row gets the norm id of the window's own request.
             If e.ReportName = "Geschossflaechen" Then
                 Dim dt As DataTable = e.Data.Copy()
                 For Each dr As DataRow In dt.Rows
-                    dr("normID") = m_NormID
+                    dr("normID") = DirectCast(sender, FReports).SQLParameters("@flnormid")
                 Next
                 e.UpdatedData = dt
             End If
         Catch ex As Exception
+            MsgBox("Fehler beim Erstellen des Berichts!" & vbNewLine & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Berichte...")
         End Try
     End Sub
 

@@ -26,20 +26,17 @@ Public Class DBLayerTests
         Assert.Equal("Unchecked", DBLayer.GetDataFromRoom(ds, "1", Room1).Rows(0)("VERMIETET"))
         Assert.Equal(0, DBLayer.GetDataFromRoom(ds, "1", "A12345-000-200-004").Rows.Count)
 
+        ' The change date is the database's own, whatever the machine's regional format.
+        Dim culture = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = New Globalization.CultureInfo("de-DE")
         DBLayer.vermietet_changed_insert(ds, "O'Brien", "1", "Checked")
+        Globalization.CultureInfo.CurrentCulture = culture
         Dim inserted As DataRow = DBLayer.GetDataFromRoom(ds, "1", "O'Brien").Rows(0)
         Assert.Equal({"Checked", "1"}, {inserted("VERMIETET"), inserted("CHUID")})
-        Assert.Equal(Now.ToString(), inserted("CHDAT"), New DateTextComparer)
-    End Sub
+        Assert.InRange(Date.ParseExact(CStr(inserted("CHDAT")), "yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture), Now.AddMinutes(-1), Now.AddMinutes(1))
 
-    ''' <summary>Two times written by Now's text form are equal within a minute.</summary>
-    Private Class DateTextComparer
-        Implements IEqualityComparer(Of Object)
-        Public Overloads Function Equals(x As Object, y As Object) As Boolean Implements IEqualityComparer(Of Object).Equals
-            Return Math.Abs((CDate(x) - CDate(y)).TotalMinutes) < 1
-        End Function
-        Public Overloads Function GetHashCode(obj As Object) As Integer Implements IEqualityComparer(Of Object).GetHashCode
-            Return 0
-        End Function
-    End Class
+        ds.ExcecuteNonQuery("drop table T_FM_FLMAN_ZUSATZ")
+        Assert.StartsWith("Fehler beim Speichern des Vermietet-Status", Answering(Sub() DBLayer.Vermietet_changed_update(ds, Room1, "1", "Checked")).Single())
+        Assert.StartsWith("Fehler beim Speichern des Vermietet-Status", Answering(Sub() DBLayer.vermietet_changed_insert(ds, Room1, "1", "Checked")).Single())
+    End Sub
 End Class

@@ -142,6 +142,9 @@ Public Class HostJobsTests
         Dim lines = IO.File.ReadAllLines(excel)
         Assert.Equal("Raumnummer" & vbTab & "Raumnutzung" & vbTab & "Nettofläche (m²)" & vbTab & "Bauteil", lines(0))
         Assert.StartsWith(Ui.Room1 & vbTab & "Büro", lines(1))
+
+        host.DataSource.ExcecuteNonQuery("drop table QRR_RAUM")
+        Assert.StartsWith("Fehler beim Erstellen des Berichts", Report(window, "Word").Single())
     End Sub
 
     <Fact>
@@ -227,6 +230,10 @@ Public Class HostJobsTests
         Assert.Equal({"10", "41", "42", "2", "2", "A12345"}, {"@gversid", "@dversid", "@kversid", "@flversid", "@flnormid", "@lixegid"}.Select(Function(k) window.SQLParameters(k).ToString()))
         Assert.Equal("Normname=GIF", window.ReportParameters.Select(Function(p) p.Name & "=" & p.Value).Single())
         Assert.Equal({2}, Geschossflaechen(window))
+        ' A later request for another norm leaves the first window's norm as it was.
+        host.ReportNorm.Value = 1
+        Answering(Sub() host.ReportButton.PerformClick())
+        Assert.Equal({2}, Geschossflaechen(window))
 
         Assert.Equal({"Möchten Sie den Bericht öffnen?"}, Report(window, "Excel"))
         Assert.True(IO.File.Exists(IO.Path.Combine(IO.Path.GetTempPath(), "Raumliste.xlsx")))
@@ -235,5 +242,8 @@ Public Class HostJobsTests
         For Each word In WordFiles().Except(before)
             IO.File.Delete(word)
         Next
+
+        host.DataSource.ExcecuteNonQuery("drop table QRR_RAUM")
+        Assert.StartsWith("Fehler beim Erstellen des Berichts", Report(window, "Excel").Single())
     End Sub
 End Class

@@ -29,8 +29,9 @@ Public Class PanelTests
     Public Sub WithoutDataSourceOrVersionThePanelSaysSo()
         Dim host As New Example.HostForm(IO.Path.GetTempFileName() & ".db", False)
         TORTERIO.XMLStructure.XMLProject.ActiveProject.DataSources.Clear()
-        Answering(Sub() host.Show())
+        Assert.Empty(Answering(Sub() host.Show()))
         Assert.True(Find(Of Label)(host.Panel, "lblNoDataSource").Visible)
+        Assert.Equal(0.0F, Find(Of TableLayoutPanel)(host.Panel, "TableLayoutPanel1").RowStyles(1).Height)
 
         host = StartHost()
         host.DataSource.ExcecuteNonQuery("delete from T_FM_VERSION")
@@ -52,6 +53,9 @@ Public Class PanelTests
 
         SelectRooms(host, Room1, Room2)
         Assert.Equal({"Büroraum (NF2.1)", "Bauteil A", "Mieter Müller"}, {Text(host, "txtFLNutz"), Text(host, "tbBauteil"), Text(host, "CBFLKommentar")})
+        host.DataSource.ExcecuteNonQuery("update T_FM_FLMAN_ZUSATZ set VERMIETET = 'Indeterminate' where RKV_ID in (@p0)", {Room1, Room2}.ToList())
+        SelectRooms(host, Room1, Room2)
+        Assert.Equal(CheckState.Indeterminate, Find(Of CheckBox)(host.Panel, "chkMietflaeche").CheckState)
 
         SelectRooms(host)
         Assert.True(Find(Of Label)(host.Panel, "lblNotSelected").Visible)
@@ -73,6 +77,10 @@ Public Class PanelTests
 
         SelectRooms(host, "A12345-000-200-002")
         Assert.Equal({"Keine Zuweisung!", "2026-11-05 08:00:00"}, {Text(host, "txtFLNutz"), Text(host, "txtDatum")})
+
+        host.DataSource.ExcecuteNonQuery("update T_FM_FLMAN_ZUSATZ set VERMIETET_KOMMENTAR = null where RKV_ID = @p0", Room1)
+        SelectRooms(host, Room1, Room2, Room3)
+        Assert.Equal("**MB**", Text(host, "CBFLKommentar"))
 
         DRARALIOSecurityProvider.Policies(FLMain.ProvidedName).AllowRead = False
         SelectRooms(host, Room1)
@@ -198,6 +206,9 @@ Public Class PanelTests
 
         Assert.Equal({"Wollen Sie die Daten wirklich zurücksetzen?"}, Click(host, "cmdMietflaecheReset", DialogResult.Yes))
         Assert.Equal(CheckState.Indeterminate, Find(Of CheckBox)(host.Panel, "chkMietflaeche").CheckState)
+
+        host.DataSource.ExcecuteNonQuery("drop table T_FM_FLMAN_ZUSATZ")
+        Assert.StartsWith("Fehler beim Speichern der Mietfläche", Click(host, "cmdMietflaecheSpeichern").Single())
     End Sub
 
     <Fact>
@@ -226,6 +237,13 @@ Public Class PanelTests
         Assert.Equal("Bauteil C", Query(host, "select BAUTEIL from QRR_RAUM where RKV_ID = @p0", Room3).Rows(0)(0))
         Assert.Equal("Bauteil C", Text(host, "tbBauteil"))
         Assert.Equal("Bauteil C", host.Properties(Room3)("FLBTTEXT").Value)
+        ' The room had no row before, so its rented state is none.
+        Assert.Empty(SelectRooms(host, "A12345-000-200-004"))
+        host.Panel.Getitems("1")
+        Assert.Equal({"Bauteil C", "Indeterminate"}, {Text(host, "tbBauteil"), Find(Of CheckBox)(host.Panel, "chkMietflaeche").CheckState.ToString()})
+
+        host.DataSource.ExcecuteNonQuery("drop table T_FM_FLMAN_ZUSATZ")
+        Assert.StartsWith("Fehler beim Speichern der Bauteilzuweisung", Click(host, "cmdBauteil").Single())
     End Sub
 
     ' J11
@@ -239,6 +257,9 @@ Public Class PanelTests
         Assert.Equal({"Alle Daten wurden erfolgreich gespeichert!"}, Click(host, "cmdAllesSpeichern"))
         Assert.Equal({"Bauteil D", "Checked", "Flur vermietet"}, Query(host, "select BTTEXT, VERMIETET, VERMIETET_KOMMENTAR from T_FM_FLMAN_ZUSATZ where RKV_ID = 'A12345-000-100-004'").Rows(0).ItemArray)
         Assert.Equal("Bauteil D", Text(host, "tbBauteil"))
+
+        host.DataSource.ExcecuteNonQuery("drop table T_FM_FLMAN_ZUSATZ")
+        Assert.StartsWith("Fehler beim Speichern", Click(host, "cmdAllesSpeichern").Single())
     End Sub
 
     ' J12

@@ -132,6 +132,7 @@ Namespace Flaechenmanagement
                     m_PManager.PublishInformation("Beschriften", "FLMan", Nothing, Nothing)
                 End If
             Catch ex As Exception
+                m_Log.Error("FLDataProvider", ex)
             End Try
         End Sub
 
