@@ -195,16 +195,12 @@ Partial Public Class FLMain
             panFL.Visible = True
 
             Dim RKVId As String = "" 'Liste der relevanten RKVIds (für SQL)
-            Dim OEId As String = "" 'Liste der relevanten OEIds (für SQL)
             m_arrRKVIds = New ArrayList
             For Each obj As ISHGBase In FOList
                 Dim tmpRKVID As String = obj.RKVId
                 ' Builds a quoted SQL IN list with single quotes doubled, e.g. ab'c and X give
                 ' 'ab''c','X' after the trailing comma is trimmed.
                 RKVId &= "'" & tmpRKVID.Replace("'", "''") & "',"
-                If tmpRKVID.Length > 14 Then
-                    OEId &= tmpRKVID.Substring(0, 14) & ","
-                End If
 
                 'ArrayList für Updates
                 m_arrRKVIds.Add(obj.RKVId)
@@ -212,7 +208,6 @@ Partial Public Class FLMain
             Next
 
             RKVId = RKVId.TrimEnd(","c)
-            OEId = OEId.TrimEnd(","c)
             m_RKVIds = RKVId
 
             'Hole Flächennutzung
@@ -254,7 +249,6 @@ Partial Public Class FLMain
                         txtDatum.Text = NOFLDateVariation
                     ElseIf Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
                         Dim tmpFlNutz As String = dt.Rows(0).Item("FLNUTZ_TEXT").ToString
-                        Dim tmpRKV As String = dt.Rows(0).Item("RKV_ID")
 
                         Dim different As Boolean = False
                         ' Levels are loaded only for the first row's assignment.
@@ -287,9 +281,6 @@ Partial Public Class FLMain
                         txtDatum.Text = NOFLDate
                     End If
 
-                    Dim strArray(m_arrRKVIds.Count - 1) As String
-                    m_arrRKVIds.CopyTo(strArray)
-                    m_datasource.Connection.CreateCommand().Dispose()
                     m_datasource.CloseConnection()
 
 
@@ -490,8 +481,8 @@ Partial Public Class FLMain
 
             Dim chosenRKVId As String = TORTERIO.BLL.Common.ObjectKeyProvider.GetRKVIds_FromCurrentSel_SQLIn("*")
 
-            If RKVIds = String.Empty AndAlso Not XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc Is Nothing AndAlso CType(XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects, ArrayList).Count > 0 Then
-                For Each actobj As ISHGBase In CType(XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects, ArrayList)
+            If RKVIds = String.Empty AndAlso Not XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc Is Nothing AndAlso XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects.Count > 0 Then
+                For Each actobj As ISHGBase In XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects
                     ' Matches one character, five digits, "-000" and any rest. For example,
                     ' A12345-000X becomes 'A12345-000-100'.
                     If actobj.RKVId <> String.Empty AndAlso actobj.RKVId Like "?#####-000*" Then
@@ -542,7 +533,7 @@ Partial Public Class FLMain
                 rep.SQLParameters.Add("@flnormid", cmbNorm.SelectedValue)
                 ' Starts at 1 to skip the leading quote of the quoted list, e.g. 'A12345... gives
                 ' A12345.
-                rep.SQLParameters.Add("@lixegid", RKVIds.ToString.Substring(1, 6))
+                rep.SQLParameters.Add("@lixegid", RKVIds.Substring(1, 6))
                 rep.SQLParameters.Add("@AlleVersids", FMBestandVersIds)
                 'ReportParameters
                 rep.ReportParameters.Add(New ReportParameter("Normname", Me.cmbNorm.Text))
@@ -551,7 +542,7 @@ Partial Public Class FLMain
                 m_ReportWindows.Add(rep.ID, rep)
 
                 rep.StartPosition = FormStartPosition.CenterScreen
-                CType(rep, Control).Show()
+                rep.Show()
             Else
                 MsgBox("Es wurden keine RKV Informationen im aktuellen Plan gefunden! Das Berichtsfenster kann nicht angezeigt werden.", MsgBoxStyle.Exclamation, "Berichte...")
             End If

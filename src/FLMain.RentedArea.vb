@@ -211,7 +211,7 @@ Partial Public Class FLMain
         ' This needs at least one row. With zero rooms and no rows none of the checks above
         ' return, and Rows(0) throws.
         ' A null VERMIETET reads as "", which matches no case below.
-        Dim tmpValue As Object = tbl.Rows(0)("VERMIETET").ToString
+        Dim tmpValue As String = tbl.Rows(0)("VERMIETET").ToString
         Dim tmpDifferent As Boolean = False
         For Each dr As DataRow In tbl.Rows
             If dr("VERMIETET").ToString <> tmpValue Then

@@ -334,11 +334,10 @@ Partial Public Class FLMain
 
     Private Function checkMietflaeche() As String
 
-        ' CheckState maps Unchecked to 0 and Checked to 1. The enum name is what gets stored in
-        ' VERMIETET.
-        If CStr(CInt(chkMietflaeche.CheckState)) = "0" Then
+        ' The enum name is what gets stored in VERMIETET.
+        If chkMietflaeche.CheckState = CheckState.Unchecked Then
             Return "Unchecked"
-        ElseIf CStr(CInt(chkMietflaeche.CheckState)) = "1" Then
+        ElseIf chkMietflaeche.CheckState = CheckState.Checked Then
             Return "Checked"
         Else
             Return "Indeterminate"
@@ -444,7 +443,7 @@ Partial Public Class FLMain
             newDr("nutzid") = cmbFLNutz.SelectedValue
             ' The time is formatted to whole seconds. The DateTime column converts the string back
             ' when it is stored.
-            newDr("datum") = Format(Now, FLDateFormat).ToString
+            newDr("datum") = Format(Now, FLDateFormat)
 
 
             ' Only the first entry with the same category and usage is removed. The loop exits

@@ -123,15 +123,14 @@ Partial Class FLMain
         tbBauteil.Clear()
         tbBauteilSave.Clear()
         chkMietflaeche.CheckState = CheckState.Indeterminate
-        Dim result As Object = Nothing
-        Dim sql As Object
+        Dim sql As String
         Dim dt As DataTable
         If m_RKVIds IsNot Nothing Then
             ' The version ID is quoted with single quotes doubled, and Nothing becomes an empty
             ' string. m_RKVIds is inserted as it stands and must already be a list that is valid
             ' inside IN ( ).
             sql = "Select * from T_FM_FLMAN_ZUSATZ where VersionID = '" & If(cmbversion, "").Replace("'", "''") & "' AND RKV_ID IN (" & m_RKVIds & ")"
-            dt = m_datasource.RunQuery(CStr(sql))
+            dt = m_datasource.RunQuery(sql)
             If dt.Rows.Count > 0 Then
                 ' Every row overwrites the controls, so with several rows the last one wins.
                 ' Comment and component text are only replaced when not DBNull, so a null in a
@@ -156,7 +155,7 @@ Partial Class FLMain
                 Next
             End If
         End If
-        Return result
+        Return Nothing
     End Function
 
     Private Function CheckDataSource() As Boolean

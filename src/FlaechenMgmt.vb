@@ -89,7 +89,7 @@ Public Class FlaechenMgmt
                 frep.SQLParameters.Add("@flnormid", m_NormID)
                 ' Index 1 skips the opening quote of the SQL-IN list and takes the six characters
                 ' after it. For example, "'A12345-000-100'" gives "A12345".
-                frep.SQLParameters.Add("@lixegid", RKVIDs.ToString.Substring(1, 6))
+                frep.SQLParameters.Add("@lixegid", RKVIDs.Substring(1, 6))
                 frep.SQLParameters.Add("@AlleVersids", Alleversid)
 
                 frep.ReportParameters.Add(New ReportParameter("Normname", Normname))
@@ -112,7 +112,7 @@ Public Class FlaechenMgmt
     Private Sub UpdateReportDataset(sender As Object, e As UpdateReportDataSetEventArgs)
         Try
             'Falls Berichttyp Word-Template ist
-            If CInt(e.ReportType) = 2 Then
+            If e.ReportType = UpdateReportDataSetEventArgs.ReportTypes.Word Then
                 Using ds As DataSet = FMRaum.GetRoomUniverse(Me.m_ds, FMRaum.GetRoomsFromCurrentPlanToString(New Doku360Info()))
                     If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables.Contains("Raume") Then
                         Dim outPath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), e.ReportName & "_" & DateAndTime.Now.ToString("yyyyMMddHHmmss") & ".docx")
@@ -132,7 +132,7 @@ Public Class FlaechenMgmt
             End If
 
             'Falls Berichttyp Excel ist
-            If CInt(e.ReportType) = 3 Then
+            If e.ReportType = UpdateReportDataSetEventArgs.ReportTypes.Excel Then
                 Using ds As DataSet = FMRaum.GetRoomUniverse(Me.m_ds, FMRaum.GetRoomsFromCurrentPlanToString(New Doku360Info()))
                     If ds IsNot Nothing Then
                         Dim config As TORTERIO.BLL.Report.ExcelReportConfig = New TORTERIO.BLL.Report.ExcelReportConfig(e.ReportName, e.ReportPath)
@@ -170,8 +170,8 @@ Public Class FlaechenMgmt
                 Return
             End If
 
-            ' This branch is reached only for report types other than 2 and 3. The copy leaves
-            ' e.Data unchanged, and every row gets the norm id of the window's own request.
+            ' This branch is reached only for report types other than Word and Excel. The copy
+            ' leaves e.Data unchanged, and every row gets the norm id of the window's own request.
             If e.ReportName = "Geschossflaechen" Then
                 Dim dt As DataTable = e.Data.Copy()
                 For Each dr As DataRow In dt.Rows
