@@ -39,7 +39,7 @@ Partial Public Class FLMain
         End Try
 
     End Sub
-    Private Sub dvgnutz_click(sender As Object, e As DataGridViewCellEventArgs) Handles dgvNutz.CellClick
+    Private Sub dgvNutz_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvNutz.CellClick
         ' A click on the header row reports RowIndex -1 and has no bound row.
         If e.RowIndex < 0 Then Return
         Dim r As DataRowView = dgvNutz.Rows(e.RowIndex).DataBoundItem
@@ -249,9 +249,9 @@ Partial Public Class FLMain
         Try
             ' The comparison report needs a property ID. Without one the click does nothing.
             If Not m_LiegId = String.Empty Then
-                Dim RBtest As TORTERIO.BLL.Versionsvergleich
-                RBtest = New TORTERIO.BLL.Versionsvergleich(m_datasource, m_LiegId, cmbVersion.SelectedValue, DRARALIOSecurityProvider.CurrentUser.Name, "FMVersion", 3)
-                RBtest.ShowDialog()
+                Dim frmVersionsvergleich As TORTERIO.BLL.Versionsvergleich
+                frmVersionsvergleich = New TORTERIO.BLL.Versionsvergleich(m_datasource, m_LiegId, cmbVersion.SelectedValue, DRARALIOSecurityProvider.CurrentUser.Name, "FMVersion", 3)
+                frmVersionsvergleich.ShowDialog()
             End If
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(FLMain), "Fehler beim Versionsvergleich-Bericht " + ex.Message, ex)

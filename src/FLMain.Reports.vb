@@ -214,12 +214,12 @@ Partial Public Class FLMain
         Dim curScreen As Screen = Screen.FromHandle(DirectCast(sender, FReports).Handle)
         ' The working area is split evenly across all report windows. For example, 1920 pixels and
         ' 3 windows give 640 pixels each, placed at x = 0, 640 and 1280.
-        Dim widht As Integer = CInt(curScreen.WorkingArea.Width / m_ReportWindows.Count), index As Integer = 0
+        Dim windowWidth As Integer = CInt(curScreen.WorkingArea.Width / m_ReportWindows.Count), index As Integer = 0
 
         For Each frm As Form In m_ReportWindows.Values
             frm.WindowState = FormWindowState.Normal
-            frm.Location = New Point(widht * index, 0)
-            frm.Size = New Size(widht, curScreen.WorkingArea.Height)
+            frm.Location = New Point(windowWidth * index, 0)
+            frm.Size = New Size(windowWidth, curScreen.WorkingArea.Height)
             index += 1
         Next
     End Sub

@@ -28,7 +28,7 @@ Public Class FlaechenMgmt
 
         Try
             Dim RKVIDs As String = TORTERIO.BLL.Common.ObjectKeyProvider.GetFloorIds_FromROOMs_SQLIn
-            Dim lixegids() As String = RKVIDs.Split(",")
+            Dim floorIds() As String = RKVIDs.Split(",")
             Dim selRkvIds As String = TORTERIO.BLL.Common.ObjectKeyProvider.GetRKVIds_FromCurrentSel_SQLIn("*")
 
             Dim versID As Integer = e.VersionID
@@ -46,7 +46,7 @@ Public Class FlaechenMgmt
                         ' This builds a single quoted SQL-IN literal from the first ten characters
                         ' plus "-100". For example, "A12345-000-7" becomes "'A12345-000-100'".
                         RKVIDs = "'" & gr.RKVId.Substring(0, 10) & "-100'"
-                        lixegids = RKVIDs.Split(",")
+                        floorIds = RKVIDs.Split(",")
                         Exit For
                     End If
                 Next
@@ -54,10 +54,10 @@ Public Class FlaechenMgmt
 
             ' Splitting an empty string still yields one empty element, so the first element must
             ' be checked as well as the length.
-            If Not lixegids Is Nothing AndAlso lixegids.Length > 0 AndAlso lixegids(0) <> String.Empty Then
+            If Not floorIds Is Nothing AndAlso floorIds.Length > 0 AndAlso floorIds(0) <> String.Empty Then
                 Dim reportPath As String = PlugInManager.ReportsPath
                 ' Definieren des Berichts 
-                Dim frep As New FReports(reportPath, "FM", lixegids, Me.m_ds.Connection, selRkvIds, DRARALIOSecurityProvider.CurrentUser.Name, ReportWindowStyle.singlewindow, EnumReportAusgabe.RDLC)
+                Dim frep As New FReports(reportPath, "FM", floorIds, Me.m_ds.Connection, selRkvIds, DRARALIOSecurityProvider.CurrentUser.Name, ReportWindowStyle.singlewindow, EnumReportAusgabe.RDLC)
 
                 AddHandler frep.FormClosing, AddressOf Me.ReportFormClosing
                 AddHandler frep.ArrangeReportWindows, AddressOf Me.ArrangeReportWindows
@@ -66,9 +66,9 @@ Public Class FlaechenMgmt
                 AddHandler frep.UpdateReportDataSetEvent, AddressOf Me.UpdateReportDataset
 
 
-                Dim lversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 1, lixegids(0).Substring(1, 6))
-                Dim dversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 2, lixegids(0).Substring(1, 6))
-                Dim kversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 4, lixegids(0).Substring(1, 6))
+                Dim lversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 1, floorIds(0).Substring(1, 6))
+                Dim dversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 2, floorIds(0).Substring(1, 6))
+                Dim kversid As String = GetRelatedVersionsOrActual(Me.m_ds, versID, 4, floorIds(0).Substring(1, 6))
                 ' The value starts with a space, so with no matching rows the parameter is " ",
                 ' not empty. With ids 5 and 7 it is " 5,7".
                 Dim Alleversid As String = " "
@@ -136,7 +136,7 @@ Public Class FlaechenMgmt
                 Using ds As DataSet = FMRaum.GetRoomUniverse(Me.m_ds, FMRaum.GetRoomsFromCurrentPlanToString(New Doku360Info()))
                     If ds IsNot Nothing Then
                         Dim config As TORTERIO.BLL.Report.ExcelReportConfig = New TORTERIO.BLL.Report.ExcelReportConfig(e.ReportName, e.ReportPath)
-                        Dim arrDispNames As Object = TORTERIO.BLL.Report.Word.GetColumnDisplayNames(Me.m_ds, -1, ds.DataSetName)
+                        Dim columnDisplayNames As Object = TORTERIO.BLL.Report.Word.GetColumnDisplayNames(Me.m_ds, -1, ds.DataSetName)
 
                         If ds.Tables.Contains("Raume") Then
                             ' DataColumnCollection.Remove throws for a missing column, so each
@@ -145,13 +145,13 @@ Public Class FlaechenMgmt
                             If ds.Tables("Raume").Columns.Contains("raum_tab_Fenster") Then ds.Tables("Raume").Columns.Remove("raum_tab_Fenster")
                         End If
 
-                        ' arrDispNames is typed Object, so Count, ContainsKey and the indexer are
+                        ' columnDisplayNames is typed Object, so Count, ContainsKey and the indexer are
                         ' resolved late at run time.
-                        If arrDispNames IsNot Nothing AndAlso arrDispNames.Count > 0 Then
+                        If columnDisplayNames IsNot Nothing AndAlso columnDisplayNames.Count > 0 Then
                             For Each dt As DataTable In ds.Tables
                                 For Each dc As DataColumn In dt.Columns
-                                    If arrDispNames.ContainsKey(dc.ColumnName) Then
-                                        dc.Caption = arrDispNames(dc.ColumnName)
+                                    If columnDisplayNames.ContainsKey(dc.ColumnName) Then
+                                        dc.Caption = columnDisplayNames(dc.ColumnName)
                                     End If
                                 Next
                                 dt.AcceptChanges()
@@ -252,13 +252,13 @@ Public Class FlaechenMgmt
 
     Private Sub UpdateReportWindows()
         Dim RKVIDs As String = TORTERIO.BLL.Common.ObjectKeyProvider.GetFloorIds_FromROOMs_SQLIn
-        Dim lixegids() As String = RKVIDs.Split(",")
+        Dim floorIds() As String = RKVIDs.Split(",")
         Dim selRkvIds As String = TORTERIO.BLL.Common.ObjectKeyProvider.GetRKVIds_FromCurrentSel_SQLIn("NETTOFLAECHE")
         If RKVIDs = String.Empty AndAlso XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc IsNot Nothing AndAlso XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects.Count > 0 Then
             For Each gr As TORTERIOGraphObjects.ISHGBase In XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects
                 If Not gr.RKVId = String.Empty AndAlso gr.RKVId Like "?#####-000*" Then
                     RKVIDs = "'" & gr.RKVId.Substring(0, 10) & "-100'"
-                    lixegids = RKVIDs.Split(",")
+                    floorIds = RKVIDs.Split(",")
                     Exit For
                 End If
             Next
@@ -267,7 +267,7 @@ Public Class FlaechenMgmt
         ' The current selection and floor ids are pushed to every open report window.
         For Each frep As FReports In Me.m_ReportWindows.Values
             frep.SelectedObjects = selRkvIds
-            frep.ObjectList = lixegids
+            frep.ObjectList = floorIds
         Next
 
     End Sub
