@@ -1,7 +1,7 @@
 Imports GarlaRen.Tests.Ui
 
 Public Class DBLayerTests
-    ' J21: DBLayer's public calls on quoted and unquoted id lists and ids with a quote.
+    ' DBLayer's public calls on quoted and unquoted id lists and ids with a quote.
     <Fact>
     Public Sub PublicCallsReadAndWriteTheDatabase()
         Dim host = StartHost()

@@ -1,7 +1,7 @@
 Imports GarlaRen.Tests.Ui
 Imports DRARALIOSecure
 
-''' <summary>The panel FLMain as the example host joins it (jobs J1 to J12).</summary>
+''' <summary>The panel FLMain as the example host joins it.</summary>
 Public Class PanelTests
     Private Shared Function Items(host As Example.HostForm, combo As String) As String()
         Dim c = Find(Of ComboBox)(host.Panel, combo)
@@ -12,7 +12,6 @@ Public Class PanelTests
         Return Query(host, "select BELEG_ID from T_FM_BELEGFLAECHE where RKV_ID = @p0 and VERSIONID = @p1", rkvId, version).Rows(0)(0)
     End Function
 
-    ' J1
     <Fact>
     Public Sub OpeningFillsNormsVersionsHeaderAndPublishes()
         Dim host = StartHost()
@@ -42,7 +41,6 @@ Public Class PanelTests
         Assert.Equal("Keine Version vorhanden!", Text(host, "txtFLNutz"))
     End Sub
 
-    ' J2
     <Fact>
     Public Sub SelectingRoomsShowsTheirAssignment()
         Dim host = StartHost()
@@ -88,7 +86,6 @@ Public Class PanelTests
         Assert.False(Find(Of Button)(host.Panel, "cmdAddFLNutz").Enabled)
     End Sub
 
-    ' J3
     <Fact>
     Public Sub ChoosingANormFillsItsCategoriesAndPublishesForIt()
         Dim host = StartHost()
@@ -100,7 +97,6 @@ Public Class PanelTests
         Assert.Equal("1", host.Properties("A12345-000-200-002")("FLVersID").Value)
     End Sub
 
-    ' J4
     <Fact>
     Public Sub ChoosingACategoryAndAUsageShowsUsagesAndLevels()
         Dim host = StartHost()
@@ -126,7 +122,6 @@ Public Class PanelTests
         Assert.False(Find(Of Button)(host.Panel, "cmdAddFLNutz").Enabled)
     End Sub
 
-    ' J5
     <Fact>
     Public Sub AssigningGivesTheSelectedRoomsTheUsage()
         Dim host = StartHost()
@@ -143,7 +138,6 @@ Public Class PanelTests
         Assert.NotEqual(0, Find(Of DataGridView)(host.Panel, "dgvNutz").Rows.Count)
     End Sub
 
-    ' J6
     <Fact>
     Public Sub RemovingTakesTheAssignmentAway()
         Dim host = StartHost()
@@ -155,7 +149,6 @@ Public Class PanelTests
         Assert.Equal("Keine Zuweisung!", Text(host, "txtFLNutz"))
     End Sub
 
-    ' J7
     <Fact>
     Public Sub SuggestionsDialogTakesTheMostFrequentUsage()
         Dim host = StartHost()
@@ -169,7 +162,6 @@ Public Class PanelTests
         Assert.Equal(3, Assignment(host, Room3, 1))
     End Sub
 
-    ' J8
     <Fact>
     Public Sub ClickingAGridRowChoosesItsUsage()
         Dim host = StartHost()
@@ -191,7 +183,6 @@ Public Class PanelTests
         Assert.Equal(0, Find(Of DataGridView)(host.Panel, "dgvHistory").Rows.Count)
     End Sub
 
-    ' J9
     <Fact>
     Public Sub RentedAreaAndCommentAreSaved()
         Dim host = StartHost()
@@ -226,7 +217,6 @@ Public Class PanelTests
         Assert.Equal(2, Query(host, "select * from T_FM_FLMAN_ZUSATZ where VERMIETET_KOMMENTAR = '**MB**'").Rows.Count)
     End Sub
 
-    ' J10
     <Fact>
     Public Sub ComponentIsSavedForTheSelectedRooms()
         Dim host = StartHost()
@@ -246,7 +236,6 @@ Public Class PanelTests
         Assert.StartsWith("Fehler beim Speichern der Bauteilzuweisung", Click(host, "cmdBauteil").Single())
     End Sub
 
-    ' J11
     <Fact>
     Public Sub SaveAllWritesComponentRentedStateAndComment()
         Dim host = StartHost()
@@ -262,7 +251,6 @@ Public Class PanelTests
         Assert.StartsWith("Fehler beim Speichern", Click(host, "cmdAllesSpeichern").Single())
     End Sub
 
-    ' J12
     <Fact>
     Public Sub ChangingTheVersionShowsAndPublishesIt()
         Dim host = StartHost()

@@ -3,8 +3,8 @@ Imports DRARALIOSecure
 Imports TORTERIO.BLL.DRARALIO
 Imports TORTERIO.XMLStructure.XMLDocument
 
-''' <summary>The host's dialogs, reports, help, publishing and the web plug-in (jobs J13 to J20).</summary>
-Public Class HostJobsTests
+''' <summary>The host's dialogs, reports, help, publishing and the web plug-in.</summary>
+Public Class HostTests
     Private Const NoRkvIds As String = "Es wurden keine RKV Informationen im aktuellen Plan gefunden! Das Berichtsfenster kann nicht angezeigt werden."
 
     Private Shared Function Header(host As Example.HostForm) As TORTERIO.PlugInLib.ucHeader
@@ -34,7 +34,6 @@ Public Class HostJobsTests
         XMLDoc.CurrentXMLDoc.GraphDoc.GraphObjects.Clear()
     End Sub
 
-    ' J13
     <Fact>
     Public Sub VersionManagementGetsTheRightsAndRefillsVersions()
         Dim host = StartHost()
@@ -71,7 +70,6 @@ Public Class HostJobsTests
         Assert.Equal("Büroraum (NF2.1)", Text(host, "txtFLNutz"))
     End Sub
 
-    ' J14
     <Fact>
     Public Sub AutomaticAssignmentGetsPropertyNormAndFloor()
         Dim host = StartHost()
@@ -79,7 +77,6 @@ Public Class HostJobsTests
         Assert.Equal("Automatische Zuweisung" & vbLf & "Liegenschaft: A12345" & vbCrLf & "Norm: 1" & vbCrLf & "Alle Geschosse: True" & vbCrLf & "Geschoss: A12345-000-100" & vbCrLf, seen.Single())
     End Sub
 
-    ' J15
     <Fact>
     Public Sub VersionComparisonGetsPropertyAndVersion()
         Dim host = StartHost()
@@ -98,7 +95,6 @@ Public Class HostJobsTests
         Assert.False(Find(Of Button)(host.Panel, "cmdVersionsvergleich").Visible)
     End Sub
 
-    ' J16
     <Fact>
     Public Sub ReportWindowGetsParametersAndItsEvents()
         Dim host = StartHost()
@@ -163,7 +159,6 @@ Public Class HostJobsTests
         Assert.Equal(count, ReportWindows().Count)
     End Sub
 
-    ' J17
     <Fact>
     Public Sub HelpOpensThePanelsPage()
         Dim host = StartHost()
@@ -171,7 +166,6 @@ Public Class HostJobsTests
         Assert.Equal({"ms-its:hilfesystem.chm::/Flaechenmanagement.chm::/Flaechenmanagement.htm#FmUeberschrift"}, host.Manager.HelpRequests)
     End Sub
 
-    ' J18
     <Fact>
     Public Sub ReopeningThePlanRenewsRightsVersionsDataAndReportWindows()
         Dim host = StartHost()
@@ -189,7 +183,6 @@ Public Class HostJobsTests
         Assert.Equal("'" & Ui.Room2 & "'", window.SelectedObjects)
     End Sub
 
-    ' J19
     <Fact>
     Public Sub PublishAllSendsEveryRoomsPropertiesToTheHost()
         Dim host = StartHost()
@@ -218,7 +211,6 @@ Public Class HostJobsTests
         Assert.Equal(6, host.Manager.Published("GarlaRen.DRARALIODataCollector").Count)
     End Sub
 
-    ' J20
     <Fact>
     Public Sub WebReportRequestOpensTheReportWindow()
         Dim host = StartHost()
