@@ -8,7 +8,7 @@ Imports Microsoft.Reporting.WinForms
 Imports System.IO
 Imports TORTERIO.Globals
 
-<TORTERIO.PlugInLib.PlugInInfo("Flaechenmanagement_Web", True, "Flaechenmanagement_Web.", False, "", True), TORTERIO.PlugInLib.SecurityInfo(True, "Flaechenmanagement")> _
+<TORTERIO.PlugInLib.PlugInInfo("Flaechenmanagement_Web", True, "Flaechenmanagement_Web.", False, "", True), TORTERIO.PlugInLib.SecurityInfo(True, FLMain.ProvidedName)> _
 Public Class FlaechenMgmt
 
     ''' <summary>

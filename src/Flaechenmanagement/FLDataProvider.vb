@@ -55,7 +55,7 @@ Namespace Flaechenmanagement
 
         Public ReadOnly Property ProvidedName() As String Implements TORTERIO.XMLStructure.IElementsDataProvider.ProvidedName
             Get
-                Return "Flaechenmanagement"
+                Return FLMain.ProvidedName
             End Get
         End Property
 
@@ -148,7 +148,7 @@ Namespace Flaechenmanagement
                         ' FloorId must have at least 6 characters. A shorter one throws, the Catch
                         ' logs it, and the remaining floors are skipped.
                         Dim Vers As DataTable = GetVersionBestandByBerIdAndRKVId(m_ds, 3, FloorId.Substring(0, 6))
-                        Dim vsecpolicy As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend("Flaechenmanagement", FloorId)
+                        Dim vsecpolicy As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(FLMain.ProvidedName, FloorId)
                         m_Log.Debug("FLDataProvider: " & vsecpolicy.ToString)
 
                         For Each version As DataRow In Vers.Rows
@@ -209,7 +209,7 @@ Namespace Flaechenmanagement
 
                 ' A missing assignment date becomes a fixed text instead of DBNull. IIf evaluates
                 ' both branches, but reading a DBNull item does not throw.
-                Prop = New PropertyValue("FLDate", IIf(IsDBNull(Row("CHDAT")), "Keine Zuweisungsdatum!", Row("CHDAT")), strPubFLDateDisplayName, strPubCategory, strPubFLDateDesc, GetType(String).FullName)
+                Prop = New PropertyValue("FLDate", IIf(IsDBNull(Row("CHDAT")), FLMain.NOFLDate, Row("CHDAT")), strPubFLDateDisplayName, strPubCategory, strPubFLDateDesc, GetType(String).FullName)
                 Properties.Add(Prop.Name, Prop)
 
                 Prop = New PropertyValue("FLBTTEXT", Row("Bauteil").ToString(), strPubBTDisplayName, strPubCategory, strPubBTDesc, GetType(String).FullName)
