@@ -6,9 +6,6 @@ Partial Public Class FLMain
     Inherits TORTERIO.PlugInLib.AbstractPlugInUC
 
 
-
-    'Required by the Windows Form Designer
-
     Private Sub mietflaeche_speichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMietflaecheSpeichern.Click
         Try
             Dim kommentarcheck As Boolean
